@@ -1,0 +1,53 @@
+Partial Class FrmMain
+    Inherits System.Windows.Forms.Form
+
+    Private WithEvents statusStripMain As System.Windows.Forms.StatusStrip
+    Private WithEvents toolStripStatusLabelStatus As System.Windows.Forms.ToolStripStatusLabel
+    Private WithEvents toolStripProgressBar1 As System.Windows.Forms.ToolStripProgressBar
+    Private WithEvents toolStripStatusLabel1 As System.Windows.Forms.ToolStripStatusLabel
+    Private WithEvents toolStripStatusSpecInfo As System.Windows.Forms.ToolStripStatusLabel
+    Private WithEvents menuStripMain As System.Windows.Forms.MenuStrip
+    Private WithEvents bearbeitenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Private WithEvents klassenUndValueeLöschenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContextMenuRules As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ToolStripMenuItemAddRules As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
+    Private WithEvents SplitContainer2 As System.Windows.Forms.SplitContainer
+    Private WithEvents tabControlDefinitions As System.Windows.Forms.TabControl
+    Private WithEvents tabRules As System.Windows.Forms.TabPage
+    Private WithEvents SplitContainerRules As System.Windows.Forms.SplitContainer
+    Public WithEvents dataGridViewRules As System.Windows.Forms.DataGridView
+    Private WithEvents tabResult As System.Windows.Forms.TabPage
+    Private WithEvents dataGridViewResult As System.Windows.Forms.DataGridView
+    Friend WithEvents ToolStripMainMenu As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripButtonProjectNew As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonProjectOpen As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator9 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripButtonSave As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonSaveAs As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripButtonUndo As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonRedo As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripButtonGenerateTable As System.Windows.Forms.ToolStripButton
+    Friend WithEvents NotifyIcon1 As System.Windows.Forms.NotifyIcon
+    Friend WithEvents SaveFileDialogONE As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents RedoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UndoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents HILFEToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Private WithEvents toolStripRules As System.Windows.Forms.ToolStrip
+    Private WithEvents toolStripButtonRuleAdd As System.Windows.Forms.ToolStripButton
+    Private WithEvents toolStripButtonRuleDelete As System.Windows.Forms.ToolStripButton
+    Private WithEvents toolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Private WithEvents toolStripButtonRuleDuplicate As System.Windows.Forms.ToolStripButton
+    Private WithEvents ToolStrip4 As System.Windows.Forms.ToolStrip
+    Private WithEvents ToolStripButtonRuleLineAdd As System.Windows.Forms.ToolStripButton
+    Private WithEvents ToolStripButtonRuleLineDel As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripLabelRuleName As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolStripContainer1 As System.Windows.Forms.ToolStripContainer
+    Friend WithEvents tabAttributes As System.Windows.Forms.TabPage
+    Private WithEvents SplitContainerAttributes As System.Windows.Forms.SplitContainer
+    Public WithEvents DataGridViewAttributes As System.Windows.Forms.DataGridView
+    Private WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+End Class

@@ -1,0 +1,56 @@
+Partial Class FrmMain
+    Inherits System.Windows.Forms.Form
+
+    Private WithEvents toolStripButtonAddAttribute As System.Windows.Forms.ToolStripButton
+    Private WithEvents toolStripButtonDelAttribute As System.Windows.Forms.ToolStripButton
+    Private WithEvents DataGridViewValues As System.Windows.Forms.DataGridView
+    Private WithEvents ToolStrip5 As System.Windows.Forms.ToolStrip
+    Private WithEvents toolStripButtonDelValue As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripLabel1 As System.Windows.Forms.ToolStripLabel
+    Private WithEvents treeViewClasses As System.Windows.Forms.TreeView
+    Public WithEvents dataGridViewRuleLines As System.Windows.Forms.DataGridView
+    Friend WithEvents toolStripLabeRuleInfo As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolStripLabelRuleLinesInfo As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents DataGridViewComboBoxColumnColOpen As System.Windows.Forms.DataGridViewComboBoxColumn
+    Friend WithEvents DataGridViewComboBoxColumncolAttribute As System.Windows.Forms.DataGridViewComboBoxColumn
+    Friend WithEvents DataGridViewComboBoxColumncolCompare As System.Windows.Forms.DataGridViewComboBoxColumn
+    Friend WithEvents DataGridViewComboBoxColumncolValue As System.Windows.Forms.DataGridViewComboBoxColumn
+    Friend WithEvents DataGridViewComboBoxColumncolClose As System.Windows.Forms.DataGridViewComboBoxColumn
+    Friend WithEvents DataGridViewComboBoxColumncolConnect As System.Windows.Forms.DataGridViewComboBoxColumn
+    Friend WithEvents toolStripLabeAttributeInfo As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents toolStripLabeValueInfo As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolStripLabel2 As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripLabel3 As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripLabel4 As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripLabel5 As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolStripSeparator10 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents SplitContainerResult As System.Windows.Forms.SplitContainer
+    Friend WithEvents DataGridViewTextBoxColumn6 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewColValueInformation As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumnAttributName As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewComboBoxColumnAttributRelevance As System.Windows.Forms.DataGridViewComboBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumnFormat As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents ToolStripLabelAttributeInfo As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolStripLabelValueInfo As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolStripHeaderResult As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripStatusLabel4 As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolStripStatusLabelCntFiltered As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripLabel6 As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolStripStatusLabelCntAll As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripStatusLabel5 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripStatusLabelCntDef As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripStatusLabelUndef As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripStatusLabelCntUndef As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripButtonNext1000 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripLabelRange As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolStripButtonLast1000 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator13 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripLabelRefreshNeeded As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolStripButtonFilter2Rule As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripLabel7 As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolStripButtonFilterReset As System.Windows.Forms.ToolStripButton
+End Class

@@ -1,0 +1,54 @@
+Partial Class FrmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ToolStripSeparator15 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator14 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItemHelp As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItemUpdateLicense As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tabComment As System.Windows.Forms.TabPage
+    Private WithEvents rtbComments As System.Windows.Forms.RichTextBox
+    Friend WithEvents ToolStripStatusLabelEmpty As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripStatusEDIT As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ColeNameRule As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Action As System.Windows.Forms.DataGridViewComboBoxColumn
+    Friend WithEvents Information As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents ToolStripSeparator17 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItemInfo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator19 As System.Windows.Forms.ToolStripSeparator
+    Private WithEvents ToolStripMenuItemExport As System.Windows.Forms.ToolStripMenuItem
+    Private WithEvents ToolStripMenuItemExportXLSX As System.Windows.Forms.ToolStripMenuItem
+    Private WithEvents ToolStripMenuItem9 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator16 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents BugzillaTestopiaGenerierenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ZetaTestfallManagerGenerierenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator18 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator20 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripComboBoxRuleADD As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents ToolStripMenuItemADDAND As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemADDOR As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemsAND As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemsOR As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripButtonHelp As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents NachUpdateToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripButtonPasteValues As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonCopyValues As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripDropDownButtonCancel As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStrip2 As System.Windows.Forms.ToolStrip
+    Friend WithEvents AusschneidenToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents KopierenToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents EinfügenToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents toolStripSeparator22 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripButtonAddTimestamp As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator23 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripButtonSelNewAttribute As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonSelNewValue As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents ToolStripSeparator24 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator25 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents PseudoCodeGenerierenUndAnzeigenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents VBToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PerlToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator26 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator28 As System.Windows.Forms.ToolStripSeparator
+End Class
