@@ -84,7 +84,7 @@ Public Class ClassAttributes
 	''' Past the end, the getter returns a new empty value, so changes made to it are not stored.
 	''' The setter ignores an index that is out of range.
 	''' </summary>
-	Default Public Property Value(ByVal Index As Integer) As classValue
+	Default Public Property Item(ByVal Index As Integer) As classValue
 		Get
 			If Index > myCntValues - 1 Then
 				'leeren Wert zurückgeben, damit prozedur nicht fehlschlägt

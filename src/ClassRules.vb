@@ -32,7 +32,7 @@ Public Class ClassRules
     ''' </summary>
     Private myNumberOfRuleLines As Integer = 0
 
-    Default Public ReadOnly Property RuleLines(ByVal iIndex As Integer) As ClassRuleLines
+    Default Public ReadOnly Property Item(ByVal iIndex As Integer) As ClassRuleLines
         Get
             Return myRuleLines(iIndex)
         End Get

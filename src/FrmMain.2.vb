@@ -119,7 +119,7 @@ Partial Public Class FrmMain
 
         ' UserAppDataPath ends in a version folder. Cutting off the last path segment keeps the
         ' recent-files list in the folder above it, so every version shares one list.
-        Dim sFile As String = Application.UserAppDataPath.Substring(0, Application.UserAppDataPath.LastIndexOf("\")) & "\" & "ONEFiles.txt"
+        Dim sFile As String = Application.UserAppDataPath.Substring(0, Application.UserAppDataPath.LastIndexOf(IO.Path.DirectorySeparatorChar)) & "\" & "ONEFiles.txt"
         ' Opening with OpenOrCreate does not truncate an existing file, so the old list is deleted
         ' first. Otherwise a shorter new list would leave the tail of the longer old one behind.
         If File.Exists(sFile) Then File.Delete(sFile)
@@ -145,7 +145,7 @@ Partial Public Class FrmMain
 
     Public Sub getLastFiles()
 
-        Dim sFile As String = Application.UserAppDataPath.Substring(0, Application.UserAppDataPath.LastIndexOf("\")) & "\" & "ONEFiles.txt"
+        Dim sFile As String = Application.UserAppDataPath.Substring(0, Application.UserAppDataPath.LastIndexOf(IO.Path.DirectorySeparatorChar)) & "\" & "ONEFiles.txt"
         Dim sLine As String
         Dim lCount As Integer = 0
 

@@ -690,6 +690,9 @@ Partial Public Class FrmMain
         'Asynchrones Update in Datenbank... Aufruf im backgroundWorker-Control...
         saveAllToDB(False)
     End Sub
+    Private Sub bw_SaveProgressChanged(sender As Object, e As System.ComponentModel.ProgressChangedEventArgs)
+        toolStripProgressBar1.Value = e.ProgressPercentage
+    End Sub
     ''' <summary>
     ''' A failed save is only reported here, not retried.
     ''' </summary>

@@ -273,7 +273,7 @@ Partial Public Class FrmMain
         gsResultQuery = ""
 
         gbProjectModified = False
-        gbResultIsUpToDate = True
+        gbResultIsUpToDate = False
 
         setEditMode(False)
 

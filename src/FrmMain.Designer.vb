@@ -314,7 +314,6 @@ Partial Class FrmMain
         'tabComment
         Me.tabComment.Controls.Add(Me.ToolStrip2)
         Me.tabComment.Controls.Add(Me.rtbComments)
-        Me.tabComment.ImageKey = "(Keine)"
         Me.tabComment.Location = New System.Drawing.Point(4, 36)
         Me.tabComment.Margin = New System.Windows.Forms.Padding(0)
         Me.tabComment.Name = "tabComment"

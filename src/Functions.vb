@@ -488,7 +488,7 @@ Module Functions
         Dim lKey As String = ""
         ' UserAppDataPath ends in a version folder. Cutting it off puts the license file in the
         ' product folder, so the key is found again after a version change.
-        LicenseFileName = Application.UserAppDataPath.Substring(0, Application.UserAppDataPath.LastIndexOf("\")) + "\License_" & Application.ProductName & ".lic"
+        LicenseFileName = Application.UserAppDataPath.Substring(0, Application.UserAppDataPath.LastIndexOf(IO.Path.DirectorySeparatorChar)) + "\License_" & Application.ProductName & ".lic"
         If Not File.Exists(LicenseFileName) Then
             lKey = ""
         Else
@@ -506,7 +506,7 @@ Module Functions
 
     Public Sub writeLicenseKey(LicenseKey As String)
         Dim LicenseFileName As String = ""
-        LicenseFileName = Application.UserAppDataPath.Substring(0, Application.UserAppDataPath.LastIndexOf("\")) + "\License_" & Application.ProductName & ".lic"
+        LicenseFileName = Application.UserAppDataPath.Substring(0, Application.UserAppDataPath.LastIndexOf(IO.Path.DirectorySeparatorChar)) + "\License_" & Application.ProductName & ".lic"
 
         Try
             Dim fiLicense As New FileInfo(LicenseFileName)
@@ -658,7 +658,7 @@ Module Functions
         Dim LicenseFileName As String = ""
         Dim valKey As Boolean = False
 
-        LicenseFileName = Application.UserAppDataPath.Substring(0, Application.UserAppDataPath.LastIndexOf("\")) + "\License_" & Application.ProductName & ".lic"
+        LicenseFileName = Application.UserAppDataPath.Substring(0, Application.UserAppDataPath.LastIndexOf(IO.Path.DirectorySeparatorChar)) + "\License_" & Application.ProductName & ".lic"
 
         checkLicenseAndSetRights()
         If ONELicense.LiteMode = True Then
@@ -782,4 +782,12 @@ Module Functions
         Next
         Return True
     End Function
+    ''' <summary>
+    ''' Sets the grid's protected DoubleBuffered property, so that the result table repaints without
+    ''' flicker.
+    ''' </summary>
+    <Runtime.CompilerServices.Extension()>
+    Public Sub DoubleBuffered(grid As DataGridView, setting As Boolean)
+        GetType(DataGridView).GetProperty("DoubleBuffered", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(grid, setting, Nothing)
+    End Sub
 End Module

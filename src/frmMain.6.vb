@@ -683,6 +683,72 @@ Partial Public Class FrmMain
 
     End Sub
 
+    ''' <summary>
+    ''' Reads the opened work database back into the program, the mirror of saveAllToDB. Table
+    ''' names come from the IDs that saveAllToDB wrote.
+    ''' </summary>
+    Private Sub ReadOpenDatabase()
+        Dim reader As SQLiteDataReader
+        Dim listIDs As New List(Of Integer)
+        Dim bUpToDate As Boolean = False
+        Dim bResultExists As Boolean = False
+
+        reader = New SQLiteCommand("SELECT ID, Name, Relevance, Information FROM Attributes ORDER BY ID", ConnectionWork).ExecuteReader()
+        While reader.Read()
+            listIDs.Add(CInt(reader("ID")))
+            gcAttributes.Add(New ClassAttributes With {.AttributeName = reader("Name").ToString, .RelevanceID = CInt(reader("Relevance")), .Information = reader("Information").ToString})
+        End While
+        reader.Close()
+        giNumberOfAttributes = gcAttributes.Count
+        For i As Integer = 0 To giNumberOfAttributes - 1
+            reader = New SQLiteCommand($"SELECT Value, Information FROM Attribute_{listIDs(i)} ORDER BY ID", ConnectionWork).ExecuteReader()
+            While reader.Read()
+                gcAttributes(i).addValue(New classValue With {.ValueName = reader("Value").ToString, .Information = reader("Information").ToString})
+            End While
+            reader.Close()
+        Next
+
+        listIDs.Clear()
+        reader = New SQLiteCommand("SELECT RuleID, Name, ActionID, Info FROM Rules ORDER BY RuleID", ConnectionWork).ExecuteReader()
+        While reader.Read()
+            listIDs.Add(CInt(reader("RuleID")))
+            GcRules.Add(New ClassRules With {.RuleName = reader("Name").ToString, .Action = CInt(reader("ActionID")), .Information = reader("Info").ToString})
+        End While
+        reader.Close()
+        giNumberOfRules = GcRules.Count
+        For i As Integer = 0 To giNumberOfRules - 1
+            reader = New SQLiteCommand($"SELECT OpenBracket, Attribut, CompOP, Value, ClosedBracket, AndOrOP FROM RuleLines_{listIDs(i) - 1} ORDER BY ID", ConnectionWork).ExecuteReader()
+            While reader.Read()
+                GcRules(i).AddRuleLine(New ClassRuleLines With {.OpenBracket = reader("OpenBracket").ToString, .AttributeName = reader("Attribut").ToString, .CompareOP = reader("CompOP").ToString, .ValueName = reader("Value").ToString, .ClosedBracket = reader("ClosedBracket").ToString, .AndOrOP = reader("AndOrOP").ToString})
+            End While
+            reader.Close()
+        Next
+
+        reader = New SQLiteCommand("SELECT WindowMaximized, ResultExists, ResultIsUpToDate, Comment FROM Settings", ConnectionWork).ExecuteReader()
+        While reader.Read()
+            rtbComments.Text = reader("Comment").ToString
+            If reader("WindowMaximized").ToString = "1" Then WindowState = FormWindowState.Maximized
+            bResultExists = (reader("ResultExists").ToString = "1")
+            bUpToDate = (reader("ResultIsUpToDate").ToString = "1")
+        End While
+        reader.Close()
+
+        RefreshTreeview()
+        RefreshDGVAttributes()
+        RefreshDGVRules(False)
+        treeViewClasses.ExpandAll()
+
+        If bResultExists Then
+            CountCombinations()
+            ShowResultTable()
+            If bUpToDate Then ResultIsUpToDate(True)
+        End If
+
+        saveLastFiles(gsDatabaseUser)
+        getLastFiles()
+        gbProjectModified = False
+    End Sub
+
 
 #End Region
 

@@ -680,12 +680,6 @@ Partial Public Class FrmMain
 
 
 #End Region
-    Private Enum eResult
-        _Ok
-        _Warnung
-        _Error
-    End Enum
-
     Private Function h(eHallo As Hallo) As eResult
 
         Return eResult._Ok

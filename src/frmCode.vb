@@ -1,0 +1,2 @@
+Public Class frmCode
+End Class

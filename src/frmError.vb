@@ -1,0 +1,2 @@
+Public Class frmError
+End Class

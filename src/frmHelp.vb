@@ -1,0 +1,2 @@
+Public Class frmHelp
+End Class
