@@ -252,6 +252,9 @@ Partial Public Class FrmMain
         ToolStripMenuItemExport.DropDownDirection = ToolStripDropDownDirection.BelowRight
 
         dataGridViewResult.DoubleBuffered(True)
+        ' Mono binds a grid again when its window is created, which drops the result columns' tags;
+        ' so the window exists before the first table is bound.
+        Dim hResultGrid As IntPtr = dataGridViewResult.Handle
         AddHandler dataGridViewResult.CellPainting, AddressOf DataGridViewResultCellPainting
 
         Dim dgvCmb As DataGridViewComboBoxColumn

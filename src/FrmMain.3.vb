@@ -382,28 +382,28 @@ Partial Public Class FrmMain
         If e.State And TreeNodeStates.Selected Then
             e.Graphics.FillRectangle(Brushes.CornflowerBlue, e.Bounds)
             If iAction = 1 Then
-                TextRenderer.DrawText(e.Graphics, e.Node.Text, e.Node.NodeFont,
+                TextRenderer.DrawText(e.Graphics, e.Node.Text, If(e.Node.NodeFont, treeViewClasses.Font),
                                       e.Bounds, Color.White, Color.Empty,
                                       TextFormatFlags.VerticalCenter)
             Else
-                TextRenderer.DrawText(e.Graphics, e.Node.Text, e.Node.NodeFont,
+                TextRenderer.DrawText(e.Graphics, e.Node.Text, If(e.Node.NodeFont, treeViewClasses.Font),
                                       e.Bounds, Color.DarkRed, Color.Empty,
                                       TextFormatFlags.VerticalCenter)
             End If
         Else
             e.Graphics.FillRectangle(Brushes.WhiteSmoke, e.Bounds)
             If iAction = 1 Then
-                TextRenderer.DrawText(e.Graphics, e.Node.Text, e.Node.NodeFont,
+                TextRenderer.DrawText(e.Graphics, e.Node.Text, If(e.Node.NodeFont, treeViewClasses.Font),
                                       e.Bounds, Color.Black, Color.Empty,
                                       TextFormatFlags.VerticalCenter)
             Else
-                TextRenderer.DrawText(e.Graphics, e.Node.Text, e.Node.NodeFont,
+                TextRenderer.DrawText(e.Graphics, e.Node.Text, If(e.Node.NodeFont, treeViewClasses.Font),
                                       e.Bounds, Color.DarkRed, Color.Empty,
                                       TextFormatFlags.VerticalCenter)
             End If
         End If
 
-        If e.Node.Index = 1 Then
+        If e.Node.Index = 1 AndAlso e.Node.ForeColor <> Color.AliceBlue Then
             e.Node.ForeColor = Color.AliceBlue
         End If
     End Sub

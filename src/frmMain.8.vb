@@ -31,6 +31,9 @@ Partial Public Class FrmMain
 
     Public Sub New()
         InitializeComponent()
+        ' Mono creates a form's BindingContext on first use and then rebinds every grid, which
+        ' drops the result table's column tags and ends a running cell edit; so it exists from the start.
+        BindingContext = New BindingContext()
     End Sub
 
 #Region "Undo/Redo"
