@@ -1,3 +1,4 @@
+<Collection("ONE")>
 Public Class StartTests
 
     <Fact>

@@ -1,4 +1,5 @@
 ''' <summary>"Berechnung starten" and the jobs that stand on the combination table.</summary>
+<Collection("ONE")>
 Public Class TableTests
 
     Private Shared Function Chosen(row As Dictionary(Of String, String)) As String

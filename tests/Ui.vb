@@ -324,3 +324,21 @@ Public Module Ui
         Loop
     End Function
 End Module
+
+''' <summary>All test classes share the one running program; after the last test it is closed as a user
+''' closes its window (the unsaved changes of the tests are let go), so that Mono ends cleanly.</summary>
+<CollectionDefinition("ONE")>
+Public Class ProgramCollection
+    Implements ICollectionFixture(Of ProgramFixture)
+End Class
+
+Public Class ProgramFixture
+    Implements IDisposable
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Ui.Main IsNot Nothing Then
+            gbProjectModified = False
+            Ui.Main.Invoke(New MethodInvoker(AddressOf Ui.Main.Close))
+        End If
+    End Sub
+End Class
