@@ -68,9 +68,13 @@ Partial Public Class FrmMain
                 Dim iTemp As Integer = dataGridViewRules.CurrentRow.Index
                 _iMemSelectedRuleIndex = -1
                 GcRules.RemoveAt(giSelectedRuleID)
-                treeViewClasses.Nodes(0).Nodes(1).Nodes(giSelectedRuleID).Remove()
-                dataGridViewRules.Rows.RemoveAt(iTemp)
                 giNumberOfRules = giNumberOfRules - 1
+                treeViewClasses.Nodes(0).Nodes(1).Nodes(giSelectedRuleID).Remove()
+                ' Mono enters the row below the removed one before it is gone; the selection is
+                ' set below.
+                _bTreeviewSelect = True
+                dataGridViewRules.Rows.RemoveAt(iTemp)
+                _bTreeviewSelect = False
                 If giNumberOfRules > 0 Then
                     ' The next rule moves up into the freed index. If the last rule was removed,
                     ' the new last one is chosen. Example: with three rules, deleting index 2
@@ -458,13 +462,13 @@ Partial Public Class FrmMain
             MsgBox("Sie benötigen pro Aktion mindestens eine Regel-Definitionszeile", MsgBoxStyle.Information, "Hinweis")
             Exit Sub
         Else
-            GcRules(giSelectedRuleID).DelRuleLine(iRow)
             If iRow = GcRules(giSelectedRuleID).NumberOfRuleLines - 1 And GcRules(giSelectedRuleID).NumberOfRuleLines > 1 Then
                 GcRules(giSelectedRuleID).Item(iRow - 1).AndOrOP = ""
                 With GcRules(giSelectedRuleID).Item(iRow - 1)
                     treeViewClasses.Nodes(0).Nodes(1).Nodes(giSelectedRuleID).Nodes(iRow - 1).Text = Trim(.OpenBracket & .AttributeName & " " & .CompareOP & " " & .ValueName & .ClosedBracket & " " & .AndOrOP)
                 End With
             End If
+            GcRules(giSelectedRuleID).DelRuleLine(iRow)
             ShowRuleLinesAndCheckRules(giSelectedRuleID)
             If Not iRow = 0 Then
                 dataGridViewRuleLines.Rows(iRow - 1).Selected = True

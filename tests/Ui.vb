@@ -101,32 +101,39 @@ Public Module Ui
     ''' <summary>"Neues Projekt", confirming the question about unsaved changes.</summary>
     Public Sub NewProject()
         Start()
+        ' A test that failed in the middle of a cell edit leaves the program in edit mode.
+        If gbEditMode Then Run(Sub()
+                                   For Each name In {"DataGridViewAttributes", "DataGridViewValues", "dataGridViewRules", "dataGridViewRuleLines"}
+                                       Item(Of DataGridView)(name).CancelEdit()
+                                       Item(Of DataGridView)(name).EndEdit()
+                                   Next
+                                   Main.setEditMode(False)
+                               End Sub)
         If gbProjectModified Then Press("ToolStripButtonProjectNew", MsgBoxAnswer("Yes")) Else Press("ToolStripButtonProjectNew")
     End Sub
 
     ''' <summary>Edits a grid cell as a user does: select it, type or choose the value, leave the cell.</summary>
     Public Function EditCell(gridName As String, col As Integer, row As Integer, value As String, ParamArray answers As Func(Of Form, String)()) As List(Of String)
+        Dim g = Item(Of DataGridView)(gridName)
+        ' First the click that makes the cell current, then the typing.
+        Run(Sub()
+                Dim page = TryCast(g.Parent, Control)
+                While page IsNot Nothing AndAlso TypeOf page IsNot TabPage
+                    page = page.Parent
+                End While
+                If page IsNot Nothing Then DirectCast(page.Parent, TabControl).SelectedTab = DirectCast(page, TabPage)
+                g.CurrentCell = g(col, row)
+            End Sub)
         Return Run(Sub()
-                       Dim g = Item(Of DataGridView)(gridName)
-                       Dim page = TryCast(g.Parent, Control)
-                       While page IsNot Nothing AndAlso TypeOf page IsNot TabPage
-                           page = page.Parent
-                       End While
-                       If page IsNot Nothing AndAlso DirectCast(page.Parent, TabControl).SelectedTab IsNot page Then
-                           DirectCast(page.Parent, TabControl).SelectedTab = DirectCast(page, TabPage)
-                           Application.DoEvents()
-                       End If
-                       ' Under Mono the first combo box edit of the window creates its BindingContext,
-                       ' which ends that edit at once; a user then clicks the cell again.
+                       ' Under Mono the first combo box edit of a grid can end at once; a user then clicks the cell again.
                        For attempt = 1 To 2
                            g.CurrentCell = g(col, row)
                            If g.BeginEdit(True) AndAlso g.EditingControl IsNot Nothing Then Exit For
                        Next
-                       If g.EditingControl Is Nothing Then Throw New Exception($"{gridName}({col},{row}) cannot be edited")
+                       If g.EditingControl Is Nothing Then Throw New Exception($"{gridName}({col},{row}) cannot be edited: current {g.CurrentCell?.ColumnIndex},{g.CurrentCell?.RowIndex} edit mode {gbEditMode}")
                        Dim cb = TryCast(g.EditingControl, ComboBox)
                        If cb IsNot Nothing Then cb.SelectedItem = value Else g.EditingControl.Text = value
                        g.EndEdit()
-                       Application.DoEvents()
                    End Sub, answers)
     End Function
 
