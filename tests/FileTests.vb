@@ -1,0 +1,142 @@
+''' <summary>Projects on disk: save, open, save as, recent files, examples, a file named at the start.</summary>
+<Collection("ONE")>
+Public Class FileTests
+
+    Private Shared ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "ONE-Tests")
+
+    Private Shared Function NewFile(name As String) As String
+        Directory.CreateDirectory(Folder)
+        Dim file = Path.Combine(Folder, name)
+        If IO.File.Exists(file) Then IO.File.Delete(file)
+        Return file
+    End Function
+
+    Private Shared Sub MakeProject()
+        Ui.NewProject()
+        Ui.AddAttribute("Farbe", "Sequentiell", "rot", "grün")
+        Ui.EditCell("DataGridViewAttributes", 2, 0, "Lackierung")
+        Ui.EditCell("DataGridViewValues", 1, 1, "hell")
+        Ui.AddAction("Markiere", {"(", "Farbe", "<>", "rot", ")", ""})
+        Ui.EditCell("dataGridViewRules", 2, 0, "prüfen")
+        Ui.Run(Sub() Ui.Item(Of RichTextBox)("rtbComments").Text = "Notiz zum Projekt")
+        Ui.Calculate()
+    End Sub
+
+    <Fact>
+    Public Sub ASavedProjectOpensAgainWithEverythingItHeld()
+        Dim file = NewFile("Projekt.qon")
+        MakeProject()
+        Assert.Equal("Speichern unter...", Ui.Press("ToolStripButtonSave", Ui.FileAnswer(file))(0))
+        Assert.False(gbProjectModified)
+        Ui.NewProject()
+        Assert.Empty(gcAttributes)
+
+        Ui.Press("ToolStripButtonProjectOpen", Ui.FileAnswer(file))
+        Assert.Equal("Projekt.qon", Ui.OnUi(Function() Ui.Main.Text))
+        Assert.Equal({"Farbe", "1", "Lackierung"}, {gcAttributes(0).AttributeName, gcAttributes(0).RelevanceID.ToString, gcAttributes(0).Information})
+        Assert.Equal({"rot", "grün", "hell"}, {gcAttributes(0)(0).ValueName, gcAttributes(0)(1).ValueName, gcAttributes(0)(1).Information})
+        Assert.Equal({"Aktion 1", "1", "prüfen"}, {GcRules(0).RuleName, GcRules(0).Action.ToString, GcRules(0).Information})
+        Assert.Equal({"(Farbe <> rot)"}, Ui.TreeTexts(0, 1, 0))
+        Assert.Equal("Notiz zum Projekt", Ui.OnUi(Function() Ui.Item(Of RichTextBox)("rtbComments").Text))
+        Assert.Equal({"", "1"}, Ui.ResultRows().Select(Function(r) r("R0")).ToArray())
+        Assert.Equal({"2", "Aktuell"}, {Ui.Text("ToolStripStatusLabelCntAll"), Ui.Text("ToolStripLabelRefreshNeeded")})
+        Assert.False(gbProjectModified)
+
+        ' Saving again asks nothing; "Speichern unter..." writes the other file and opens it.
+        Ui.EditCell("DataGridViewAttributes", 2, 0, "neu")
+        Ui.Press("ToolStripButtonSave")
+        Dim other = NewFile("Kopie.qon")
+        Ui.Press("ToolStripButtonSaveAs", Ui.FileAnswer(other))
+        Assert.Equal("Kopie.qon", Ui.OnUi(Function() Ui.Main.Text))
+        Assert.Equal("neu", gcAttributes(0).Information)
+        Ui.Press("ToolStripMenuItemOpen", Ui.FileAnswer(file))
+        Assert.Equal("neu", gcAttributes(0).Information)
+    End Sub
+
+    <Fact>
+    Public Sub SavedAndOpenedFilesAreListedAndOpenFromThere()
+        Dim file = NewFile("Zuletzt.qon")
+        MakeProject()
+        Ui.Press("speichernUnterToolStripMenuItem", Ui.FileAnswer(file))
+        Ui.NewProject()
+        Dim entry = Ui.OnUi(Function() Ui.Item(Of ToolStripMenuItem)("ToolStripMenuItemOpenLastFiles").DropDownItems.Cast(Of ToolStripItem).FirstOrDefault(Function(i) i.Text = "Zuletzt"))
+        Assert.NotNull(entry)
+        Ui.Run(Sub() entry.PerformClick())
+        Assert.Equal({"Zuletzt.qon", "Farbe"}, {Ui.OnUi(Function() Ui.Main.Text), gcAttributes(0).AttributeName})
+    End Sub
+
+    <Fact>
+    Public Sub TheShippedExampleOpensFromBeispiele()
+        Ui.NewProject()
+        Dim examples = Ui.OnUi(Function() Ui.Item(Of ToolStripMenuItem)("ToolStripMenuItemExamples").DropDownItems.Cast(Of ToolStripItem).ToArray())
+        Assert.Equal({"Getränkeautomat"}, examples.Select(Function(i) i.Text).ToArray())
+        Ui.Run(Sub() examples(0).PerformClick())
+        Assert.Equal({"Getränk", "Größe", "Zucker"}, Ui.TreeTexts(0, 0))
+        Assert.Equal({"Kein großer Espresso", "Milch anbieten", "Teebeutel ausgeben"}, Ui.TreeTexts(0, 1))
+        Assert.Equal(5, Ui.ResultRows().Count)
+        Assert.Equal("5", Ui.Text("ToolStripStatusLabelCntAll"))
+    End Sub
+
+    ''' <summary>Runs xdotool against the program started as its own process on the same display.</summary>
+    Private Shared Function XDo(args As String) As String
+        Dim p = Process.Start(New ProcessStartInfo("xdotool", args) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim output = p.StandardOutput.ReadToEnd()
+        p.WaitForExit()
+        Return output.Trim()
+    End Function
+
+    Private Shared Sub WaitForWindow(title As String)
+        Ui.WaitFor(Function() If(XDo($"search --name ""{title}""") = "", Nothing, "found"), "a window named " & title)
+    End Sub
+
+    <Fact>
+    Public Sub AFileNamedAtTheStartIsOpenedAndAMissingOneIsReported()
+        Dim file = NewFile("Start-Projekt.qon")
+        MakeProject()
+        Ui.Press("ToolStripButtonSave", Ui.FileAnswer(file))
+        For Each arg In {file, file & ".fehlt"}
+            Dim psi As New ProcessStartInfo("mono", $"""{GetType(ONE.FrmMain).Assembly.Location}"" ""{arg}""") With {.UseShellExecute = False}
+            psi.EnvironmentVariables("TMPDIR") = NewFile("start-tmp")
+            Directory.CreateDirectory(psi.EnvironmentVariables("TMPDIR"))
+            Using program = Process.Start(psi)
+                Try
+                    WaitForWindow("Aktivierung ONE")
+                    Threading.Thread.Sleep(1000)
+                    XDo("key Escape")
+                    If arg = file Then
+                        WaitForWindow("Start-Projekt.qon")
+                    Else
+                        WaitForWindow("Datei nicht vorhanden!")
+                        Threading.Thread.Sleep(1000)
+                        XDo("key Return")
+                        WaitForWindow("Unbenannt 1.qon")
+                    End If
+                Finally
+                    program.Kill()
+                End Try
+            End Using
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub AFileThatIsNoProjectIsRefused()
+        Ui.NewProject()
+        Dim file = NewFile("kaputt.qon")
+        IO.File.WriteAllText(file, "kein Projekt")
+        Dim seen = Ui.Press("ToolStripButtonProjectOpen", Ui.FileAnswer(file), Ui.MsgBoxAnswer("OK"))
+        Assert.Equal("Datei ist fehlerhaft oder keine torlemexONE-Datei.", seen(1))
+    End Sub
+
+    <Fact>
+    Public Sub UnsavedChangesAreAskedAboutBeforeNewOrOpen()
+        Ui.NewProject()
+        Ui.AddAttribute("A", "Vollständig")
+        Dim seen = Ui.Press("ToolStripButtonProjectNew", Ui.MsgBoxAnswer("No"))
+        Assert.StartsWith("Änderungen an dem aktuellen Projekt wurden noch nicht gespeichert.", seen(0))
+        Assert.Equal({"A"}, Ui.TreeTexts(0, 0))
+        Ui.Press("ToolStripButtonProjectOpen", Ui.MsgBoxAnswer("No"))
+        Assert.Equal({"A"}, Ui.TreeTexts(0, 0))
+        Ui.Press("ToolStripMenuItemNewProject", Ui.MsgBoxAnswer("Yes"))
+        Assert.Empty(Ui.TreeTexts(0, 0))
+    End Sub
+End Class
