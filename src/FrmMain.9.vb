@@ -348,7 +348,12 @@ Partial Public Class FrmMain
     ''' </summary>
     Private Sub ToolStripMenuItemBuyLicense_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItemBuyLicense.Click
         ' Opens the purchase page in the default browser through the shell.
-        Process.Start("http://license.example/lizenz-erwerben/")
+        Try
+            Process.Start("http://license.example/lizenz-erwerben/")
+        Catch ex As System.ComponentModel.Win32Exception
+            ' Mono finds no shell to hand an address to; the desktop's xdg-open opens it.
+            Process.Start("xdg-open", "http://license.example/lizenz-erwerben/")
+        End Try
     End Sub
 
 #End Region 'MenuStrip - Lizenz erwerben

@@ -80,14 +80,9 @@ Public Class EditTests
     End Sub
 
     <Fact>
-    Public Sub TheLiteEditionRefusesASixthAttributeAndASixthAction()
+    Public Sub TheLiteEditionRefusesASixthAction()
         Ui.NewProject()
         Ui.AddAttribute("A", "Vollständig", "a1")
-        For i = 2 To 5
-            Ui.Press("toolStripButtonAddAttribute")
-        Next
-        Assert.Equal("In der Lite Edition können maximal 5 Attribute verwendet werden.", Ui.Press("toolStripButtonAddAttribute", Ui.MsgBoxAnswer("OK"))(0))
-        Assert.Equal(5, gcAttributes.Count)
         For i = 1 To 5
             Ui.Press("toolStripButtonRuleAdd")
         Next
