@@ -537,6 +537,12 @@ Partial Public Class FrmMain
         If e.RowIndex = -1 Or e.ColumnIndex = -1 Or _bLoadMode = True Then
             Exit Sub
         End If
+        ' Mono ends the first edit of the new row before it adds the row, so the name typed there
+        ' cannot be read yet: the edit is taken up again, once, after the row is added.
+        If DataGridViewValues.Rows(e.RowIndex).IsNewRow AndAlso sender IsNot Nothing Then
+            BeginInvoke(New DataGridViewCellEventHandler(AddressOf DataGridViewValues_CellEndEdit), Nothing, e)
+            Exit Sub
+        End If
         ' An empty name cell means nothing was entered. The undo entry recorded in CellBeginEdit
         ' is withdrawn so that no empty step is left in the undo list.
         If IsNothing(DataGridViewValues.Item(0, e.RowIndex).Value) Then

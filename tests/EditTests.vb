@@ -91,8 +91,24 @@ Public Class EditTests
         Assert.Equal(5, GcRules.Count)
     End Sub
 
+    ''' <summary>Types a value into the new row of the values grid with the real keyboard and mouse of the display.</summary>
+    Private Shared Sub TypeNewValue(value As String)
+        Dim p = Ui.OnUi(Function()
+                            Ui.Item(Of TabControl)("tabControlDefinitions").SelectedIndex = 1
+                            Application.DoEvents()
+                            Dim g = Grid("DataGridViewValues")
+                            Dim r = g.RectangleToScreen(g.GetCellDisplayRectangle(0, g.NewRowIndex, False))
+                            Return New Drawing.Point(r.X + r.Width \ 2, r.Y + r.Height \ 2)
+                        End Function)
+        For Each args In {$"mousemove {p.X} {p.Y} click 1", $"type --delay 30 {value}", "key Return"}
+            Process.Start("xdotool", args).WaitForExit()
+            Threading.Thread.Sleep(300)
+        Next
+        Ui.Run(Sub() Application.DoEvents())
+    End Sub
+
     <Fact>
-    Public Sub ValuesArePastedCopiedAndADuplicateNameIsRefused()
+    Public Sub ValuesArePastedCopiedTypedAndADuplicateNameIsRefused()
         Ui.NewProject()
         Ui.AddAttribute("A", "Vollständig")
         Ui.PasteValues("x", "y", "X", "")
@@ -106,6 +122,14 @@ Public Class EditTests
         Retype("DataGridViewValues", "z")
         Assert.Equal({"x", "z"}, gcAttributes(0).myValue.Select(Function(v) v.ValueName).ToArray())
         Assert.Equal({"x", "z"}, Ui.TreeTexts(0, 0, 0))
+
+        ' A name typed into the grid's new row becomes a value; a duplicate is refused there too.
+        TypeNewValue("neu")
+        Assert.Equal({"x", "z", "neu"}, Ui.TreeTexts(0, 0, 0))
+        TypeNewValue("x")
+        Assert.Equal("Wert ist bereits vorhanden.", Ui.Text("ToolStripLabelValueInfo"))
+        Retype("DataGridViewValues", "w")
+        Assert.Equal({"x", "z", "neu", "w"}, gcAttributes(0).myValue.Select(Function(v) v.ValueName).ToArray())
         Assert.False(gbEditMode)
     End Sub
 
