@@ -5,14 +5,6 @@ Imports OfficeOpenXml
 <Collection("ONE")>
 Public Class ExportTests
 
-    Private Shared Function NewFile(name As String) As String
-        Dim folder = Path.Combine(Path.GetTempPath(), "ONE-Tests")
-        Directory.CreateDirectory(folder)
-        Dim file = Path.Combine(folder, name)
-        If IO.File.Exists(file) Then IO.File.Delete(file)
-        Return file
-    End Function
-
     ''' <summary>A: a1, a2 and B: b1, b2 with "Aktion 1" marking A = a1: four rows, two of them undefined.</summary>
     Private Shared Sub SmallTable()
         Ui.NewProject()
@@ -26,7 +18,7 @@ Public Class ExportTests
     <Fact>
     Public Sub XlsxHasHeaderRowsAndOneRowPerCombination()
         SmallTable()
-        Dim file = NewFile("Tabelle.xlsx")
+        Dim file = Ui.NewFile("Tabelle.xlsx")
         Dim seen = Ui.Press("ToolStripMenuItemXLS", Ui.FileAnswer(file), Ui.MsgBoxAnswer("OK"))
         Assert.Equal("Die XLSX-Datei wurde erfolgreich angelegt.", seen(1))
         Using package As New ExcelPackage(New FileInfo(file))
@@ -48,7 +40,7 @@ Public Class ExportTests
         SmallTable()
         Dim block = Ui.FilterBlock(3)
         Ui.Run(Sub() block.Button2.PerformClick())
-        Dim file = NewFile("Tabelle.xml")
+        Dim file = Ui.NewFile("Tabelle.xml")
         Dim seen = Ui.Press("ToolStripMenuItem9", Ui.MsgBoxAnswer("OK"), Ui.FileAnswer(file), Ui.MsgBoxAnswer("OK"))
         Assert.StartsWith("Der Export erfolgt unter Berücksichtigung des aktiven Filters.", seen(0))
         Assert.Equal("Die XML-Datei wurde erfolgreich angelegt.", seen(2))
@@ -65,7 +57,7 @@ Public Class ExportTests
     <Fact>
     Public Sub BugzillaCsvHasOneTestCasePerCombination()
         SmallTable()
-        Dim file = NewFile("Testfaelle.csv")
+        Dim file = Ui.NewFile("Testfaelle.csv")
         Dim seen = Ui.Press("BugzillaTestopiaGenerierenToolStripMenuItem",
                             Ui.FormAnswer(Of ONE.frmExportBugzilla)(Sub(f)
                                                                         f.btnFileSelect.PerformClick()
@@ -85,7 +77,7 @@ Public Class ExportTests
     <Fact>
     Public Sub ZetaXmlHasOneRowPerCombination()
         SmallTable()
-        Dim file = NewFile("Zeta.xml")
+        Dim file = Ui.NewFile("Zeta.xml")
         Ui.Press("ZetaTestfallManagerGenerierenToolStripMenuItem",
                  Ui.FormAnswer(Of ONE.frmExportZeta)(Sub(f)
                                                          f.btnFileSelect.PerformClick()
@@ -106,11 +98,11 @@ Public Class ExportTests
         Ui.AddAttribute("A", "Vollständig", Enumerable.Range(1, 9).Select(Function(i) "a" & i).ToArray())
         Ui.AddAttribute("B", "Vollständig", Enumerable.Range(1, 5).Select(Function(i) "b" & i).ToArray())
         Ui.Calculate()
-        Dim xml = NewFile("Lite.xml")
+        Dim xml = Ui.NewFile("Lite.xml")
         Dim seen = Ui.Press("ToolStripMenuItemXML", Ui.FileAnswer(xml), Ui.MsgBoxAnswer("OK"))
         Assert.Equal("Begrenzung der Lite Edition:" & Environment.NewLine & "Export ist auf die ersten 40 Kombinationen begrenzt.", seen(1))
         Assert.Equal(40, XDocument.Load(xml).Root.Element("Kombinationen").Elements("Kombination").Count())
-        Dim csv = NewFile("Lite.csv")
+        Dim csv = Ui.NewFile("Lite.csv")
         seen = Ui.Press("TestToolStripMenuItemBugzilla",
                         Ui.FormAnswer(Of ONE.frmExportBugzilla)(Sub(f)
                                                                     f.btnFileSelect.PerformClick()

@@ -2,15 +2,6 @@
 <Collection("ONE")>
 Public Class FileTests
 
-    Private Shared ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "ONE-Tests")
-
-    Private Shared Function NewFile(name As String) As String
-        Directory.CreateDirectory(Folder)
-        Dim file = Path.Combine(Folder, name)
-        If IO.File.Exists(file) Then IO.File.Delete(file)
-        Return file
-    End Function
-
     Private Shared Sub MakeProject()
         Ui.NewProject()
         Ui.AddAttribute("Farbe", "Sequentiell", "rot", "grün")
@@ -24,7 +15,7 @@ Public Class FileTests
 
     <Fact>
     Public Sub ASavedProjectOpensAgainWithEverythingItHeld()
-        Dim file = NewFile("Projekt.qon")
+        Dim file = Ui.NewFile("Projekt.qon")
         MakeProject()
         Assert.Equal("Speichern unter...", Ui.Press("ToolStripButtonSave", Ui.FileAnswer(file))(0))
         Assert.False(gbProjectModified)
@@ -45,7 +36,7 @@ Public Class FileTests
         ' Saving again asks nothing; "Speichern unter..." writes the other file and opens it.
         Ui.EditCell("DataGridViewAttributes", 2, 0, "neu")
         Ui.Press("ToolStripButtonSave")
-        Dim other = NewFile("Kopie.qon")
+        Dim other = Ui.NewFile("Kopie.qon")
         Ui.Press("ToolStripButtonSaveAs", Ui.FileAnswer(other))
         Assert.Equal("Kopie.qon", Ui.OnUi(Function() Ui.Main.Text))
         Assert.Equal("neu", gcAttributes(0).Information)
@@ -55,7 +46,7 @@ Public Class FileTests
 
     <Fact>
     Public Sub SavedAndOpenedFilesAreListedAndOpenFromThere()
-        Dim file = NewFile("Zuletzt.qon")
+        Dim file = Ui.NewFile("Zuletzt.qon")
         MakeProject()
         Ui.Press("speichernUnterToolStripMenuItem", Ui.FileAnswer(file))
         Ui.NewProject()
@@ -77,51 +68,70 @@ Public Class FileTests
         Assert.Equal("5", Ui.Text("ToolStripStatusLabelCntAll"))
     End Sub
 
-    ''' <summary>Runs xdotool against the program started as its own process on the same display.</summary>
+    ''' <summary>The program started as its own process gets a display of its own, where xdotool works it.</summary>
+    Private Shared ReadOnly Display As String = ":" & (60 + New Random().Next(30)).ToString
+
     Private Shared Function XDo(args As String) As String
-        Dim p = Process.Start(New ProcessStartInfo("xdotool", args) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        Dim output = p.StandardOutput.ReadToEnd()
-        p.WaitForExit()
-        Return output.Trim()
+        Dim psi As New ProcessStartInfo("xdotool", args) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
+        psi.EnvironmentVariables("DISPLAY") = Display
+        Using p = Process.Start(psi)
+            Dim output = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            Return output.Trim()
+        End Using
     End Function
 
     Private Shared Sub WaitForWindow(title As String)
         Ui.WaitFor(Function() If(XDo($"search --name ""{title}""") = "", Nothing, "found"), "a window named " & title)
     End Sub
 
+    ''' <summary>Answers the window with a key, as a user would, until it is gone.</summary>
+    Private Shared Sub Answer(title As String, key As String)
+        WaitForWindow(title)
+        Ui.WaitFor(Function()
+                       XDo($"search --name ""{title}"" windowfocus key {key}")
+                       Threading.Thread.Sleep(500)
+                       Return If(XDo($"search --name ""{title}""") = "", "gone", Nothing)
+                   End Function, "the answer to " & title)
+    End Sub
+
     <Fact>
     Public Sub AFileNamedAtTheStartIsOpenedAndAMissingOneIsReported()
-        Dim file = NewFile("Start-Projekt.qon")
+        Dim file = Ui.NewFile("Start-Projekt.qon")
         MakeProject()
         Ui.Press("ToolStripButtonSave", Ui.FileAnswer(file))
-        For Each arg In {file, file & ".fehlt"}
-            Dim psi As New ProcessStartInfo("mono", $"""{GetType(ONE.FrmMain).Assembly.Location}"" ""{arg}""") With {.UseShellExecute = False}
-            psi.EnvironmentVariables("TMPDIR") = NewFile("start-tmp")
-            Directory.CreateDirectory(psi.EnvironmentVariables("TMPDIR"))
-            Using program = Process.Start(psi)
-                Try
-                    WaitForWindow("Aktivierung ONE")
-                    Threading.Thread.Sleep(1000)
-                    XDo("key Escape")
-                    If arg = file Then
-                        WaitForWindow("Start-Projekt.qon")
-                    Else
-                        WaitForWindow("Datei nicht vorhanden!")
-                        Threading.Thread.Sleep(1000)
-                        XDo("key Return")
-                        WaitForWindow("Unbenannt 1.qon")
-                    End If
-                Finally
-                    program.Kill()
-                End Try
-            End Using
-        Next
+        Dim tmp = Path.Combine(Path.GetTempPath(), "ONE-Tests", "start-tmp")
+        Directory.CreateDirectory(tmp)
+        Using xvfb = Process.Start(New ProcessStartInfo("Xvfb", Display & " -screen 0 1280x1024x24") With {.UseShellExecute = False, .RedirectStandardError = True})
+            Try
+                For Each arg In {file, file & ".fehlt"}
+                    Dim psi As New ProcessStartInfo("mono", $"""{GetType(ONE.FrmMain).Assembly.Location}"" ""{arg}""") With {.UseShellExecute = False}
+                    psi.EnvironmentVariables("TMPDIR") = tmp
+                    psi.EnvironmentVariables("DISPLAY") = Display
+                    Using program = Process.Start(psi)
+                        Try
+                            Answer("Aktivierung ONE", "Escape")
+                            If arg = file Then
+                                WaitForWindow("^Start-Projekt.qon$")
+                            Else
+                                Answer("Datei nicht vorhanden!", "Return")
+                                WaitForWindow("^Unbenannt 1.qon$")
+                            End If
+                        Finally
+                            program.Kill()
+                        End Try
+                    End Using
+                Next
+            Finally
+                xvfb.Kill()
+            End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub AFileThatIsNoProjectIsRefused()
         Ui.NewProject()
-        Dim file = NewFile("kaputt.qon")
+        Dim file = Ui.NewFile("kaputt.qon")
         IO.File.WriteAllText(file, "kein Projekt")
         Dim seen = Ui.Press("ToolStripButtonProjectOpen", Ui.FileAnswer(file), Ui.MsgBoxAnswer("OK"))
         Assert.Equal("Datei ist fehlerhaft oder keine torlemexONE-Datei.", seen(1))

@@ -211,6 +211,15 @@ Public Module Ui
                     End Function)
     End Function
 
+    ''' <summary>A path in the tests' own folder, with no file there yet.</summary>
+    Public Function NewFile(name As String) As String
+        Dim folder = Path.Combine(Path.GetTempPath(), "ONE-Tests")
+        Directory.CreateDirectory(folder)
+        Dim file = Path.Combine(folder, name)
+        If IO.File.Exists(file) Then IO.File.Delete(file)
+        Return file
+    End Function
+
     ' ---- answers: each acts through the dialog's UI thread and returns what the user reads ----
 
     ''' <summary>MsgBox: Mono's MessageBoxForm draws its text (field msgbox_text); buttons "Yes", "No", "OK".</summary>
