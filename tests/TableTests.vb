@@ -56,6 +56,20 @@ Public Class TableTests
     End Sub
 
     <Fact>
+    Public Sub ACancelledCalculationLeavesTheTableStale()
+        Ui.NewProject()
+        Ui.AddAttribute("A", "Vollständig", Enumerable.Range(1, 40).Select(Function(i) "a" & i).ToArray())
+        Ui.AddAttribute("B", "Vollständig", Enumerable.Range(1, 30).Select(Function(i) "b" & i).ToArray())
+        ' The cancel label is pressed while the calculation runs.
+        Ui.Run(Sub()
+                   Ui.Main.BeginInvoke(New MethodInvoker(Sub() Ui.Item(Of ToolStripItem)("ToolStripDropDownButtonCancel").PerformClick()))
+                   Ui.Item(Of ToolStripItem)("ToolStripButtonGenerateTable").PerformClick()
+               End Sub)
+        Assert.Equal({"Berechnung wurde abgebrochen", "Nicht aktuell", "Abbrechen"}, {"toolStripStatusLabelStatus", "ToolStripLabelRefreshNeeded", "ToolStripDropDownButtonCancel"}.Select(AddressOf Ui.Text).ToArray())
+        Assert.False(Ui.OnUi(Function() Ui.Item(Of ToolStripItem)("ToolStripDropDownButtonCancel").Visible))
+    End Sub
+
+    <Fact>
     Public Sub AnIncompleteActionLineIsReportedAndTheTableStaysStale()
         Ui.NewProject()
         Ui.AddAttribute("A", "Vollständig", "a1", "a2")
