@@ -551,6 +551,11 @@ Partial Public Class FrmMain
             giNumberOfValues = gcAttributes(giSelectedAttributeID).NumberOfValues
             DataGridViewValues.Rows(e.RowIndex).ErrorText = String.Empty
             ToolStripLabelValueInfo.Text = ""
+        ElseIf DataGridViewValues.Item(0, e.RowIndex).Value.ToString = "" Then
+            ' An emptied name was cancelled in CellValidating, but Mono keeps it in the cell: the
+            ' value keeps its name.
+            CancelUndoEntry()
+            DataGridViewValues.Item(0, e.RowIndex).Value = gcAttributes(giSelectedAttributeID)(e.RowIndex).ValueName
         Else
             Dim sName As String = DataGridViewValues.Item(0, e.RowIndex).Value.ToString
             Dim sInfo As String = ""

@@ -108,7 +108,7 @@ Public Class EditTests
     End Sub
 
     <Fact>
-    Public Sub ValuesArePastedCopiedTypedAndADuplicateNameIsRefused()
+    Public Sub ValuesArePastedCopiedAndTypedWhileDuplicateAndEmptyNamesAreRefused()
         Ui.NewProject()
         Ui.AddAttribute("A", "Vollständig")
         Ui.PasteValues("x", "y", "X", "")
@@ -122,6 +122,8 @@ Public Class EditTests
         Retype("DataGridViewValues", "z")
         Assert.Equal({"x", "z"}, gcAttributes(0).myValue.Select(Function(v) v.ValueName).ToArray())
         Assert.Equal({"x", "z"}, Ui.TreeTexts(0, 0, 0))
+        Ui.EditCell("DataGridViewValues", 0, 1, "")
+        Assert.Equal({"x", "z", "z"}, {gcAttributes(0)(0).ValueName, gcAttributes(0)(1).ValueName, Ui.Cell("DataGridViewValues", 0, 1)})
 
         ' A name typed into the grid's new row becomes a value; a duplicate is refused there too.
         TypeNewValue("neu")
