@@ -238,6 +238,20 @@ Partial Public Class FrmMain
         End If
     End Sub
 
+    ''' <summary>
+    ''' Mono ends an edit cancelled with Esc without raising CellEndEdit; edit mode then ends once the
+    ''' key is handled.
+    ''' </summary>
+    Private Sub Grids_EditingControlShowing(sender As Object, e As DataGridViewEditingControlShowingEventArgs) Handles DataGridViewAttributes.EditingControlShowing, DataGridViewValues.EditingControlShowing, dataGridViewRules.EditingControlShowing, dataGridViewRuleLines.EditingControlShowing
+        RemoveHandler e.Control.PreviewKeyDown, AddressOf EditingControl_PreviewKeyDown
+        AddHandler e.Control.PreviewKeyDown, AddressOf EditingControl_PreviewKeyDown
+    End Sub
+
+    Private Sub EditingControl_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs)
+        Dim oGrid As DataGridView = CType(sender, IDataGridViewEditingControl).EditingControlDataGridView
+        If e.KeyCode = Keys.Escape Then BeginInvoke(Sub() If gbEditMode AndAlso Not oGrid.IsCurrentCellInEditMode Then setEditMode(False))
+    End Sub
+
     Private Sub TestToolStripMenuItemBugzilla_Click(ByVal sender As Object, ByVal e As EventArgs) Handles TestToolStripMenuItemBugzilla.Click, BugzillaTestopiaGenerierenToolStripMenuItem.Click
         If gbEditMode Then Exit Sub
         ' An enabled filter-reset button is taken as an active filter. The export still goes ahead

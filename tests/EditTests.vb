@@ -91,16 +91,16 @@ Public Class EditTests
         Assert.Equal(5, GcRules.Count)
     End Sub
 
-    ''' <summary>Types a value into the new row of the values grid with the real keyboard and mouse of the display.</summary>
-    Private Shared Sub TypeNewValue(value As String)
+    ''' <summary>Clicks a cell of the values grid and types with the real keyboard of the display.</summary>
+    Private Shared Sub UseKeyboard(row As Integer, ParamArray commands As String())
         Dim p = Ui.OnUi(Function()
                             Ui.Item(Of TabControl)("tabControlDefinitions").SelectedIndex = 1
                             Application.DoEvents()
                             Dim g = Grid("DataGridViewValues")
-                            Dim r = g.RectangleToScreen(g.GetCellDisplayRectangle(0, g.NewRowIndex, False))
+                            Dim r = g.RectangleToScreen(g.GetCellDisplayRectangle(0, If(row < 0, g.NewRowIndex, row), False))
                             Return New Drawing.Point(r.X + r.Width \ 2, r.Y + r.Height \ 2)
                         End Function)
-        For Each args In {$"mousemove {p.X} {p.Y} click 1", $"type --delay 30 {value}", "key Return"}
+        For Each args In {$"mousemove {p.X} {p.Y} click 1"}.Concat(commands)
             Process.Start("xdotool", args).WaitForExit()
             Threading.Thread.Sleep(300)
         Next
@@ -126,12 +126,17 @@ Public Class EditTests
         Assert.Equal({"x", "z", "z"}, {gcAttributes(0)(0).ValueName, gcAttributes(0)(1).ValueName, Ui.Cell("DataGridViewValues", 0, 1)})
 
         ' A name typed into the grid's new row becomes a value; a duplicate is refused there too.
-        TypeNewValue("neu")
+        UseKeyboard(-1, "type neu", "key Return")
         Assert.Equal({"x", "z", "neu"}, Ui.TreeTexts(0, 0, 0))
-        TypeNewValue("x")
+        UseKeyboard(-1, "type x", "key Return")
         Assert.Equal("Wert ist bereits vorhanden.", Ui.Text("ToolStripLabelValueInfo"))
         Retype("DataGridViewValues", "w")
         Assert.Equal({"x", "z", "neu", "w"}, gcAttributes(0).myValue.Select(Function(v) v.ValueName).ToArray())
+
+        ' Esc cancels an edit and leaves edit mode, so the toolbar works again.
+        UseKeyboard(0, "key F2", "type abc", "key Escape")
+        Assert.Equal("x", gcAttributes(0)(0).ValueName)
+        Assert.True(Ui.OnUi(Function() Ui.Item(Of ToolStrip)("ToolStripMainMenu").Enabled))
         Assert.False(gbEditMode)
     End Sub
 
