@@ -70,11 +70,11 @@ Partial Public Class FrmMain
                 GcRules.RemoveAt(giSelectedRuleID)
                 giNumberOfRules = giNumberOfRules - 1
                 treeViewClasses.Nodes(0).Nodes(1).Nodes(giSelectedRuleID).Remove()
-                ' Mono enters the row below the removed one before it is gone; the selection is
-                ' set below.
-                _bTreeviewSelect = True
+                ' Mono enters the row below the removed one before it is gone; the selection is set
+                ' below.
+                gbReset = True
                 dataGridViewRules.Rows.RemoveAt(iTemp)
-                _bTreeviewSelect = False
+                gbReset = False
                 If giNumberOfRules > 0 Then
                     ' The next rule moves up into the freed index. If the last rule was removed,
                     ' the new last one is chosen. Example: with three rules, deleting index 2

@@ -246,7 +246,10 @@ Partial Public Class FrmMain
         ' index, so all three stay aligned.
         gcAttributes.RemoveAt(iTmpSelIndex)
         treeViewClasses.Nodes(0).Nodes(0).Nodes(iTmpSelIndex).Remove()
+        ' Mono enters the row below the removed one before it is gone; the selection is set below.
+        gbReset = True
         DataGridViewAttributes.Rows.RemoveAt(iTmpSelIndex)
+        gbReset = False
 
         ' After the last attribute is deleted, -1 marks that nothing is selected, and the values
         ' grid is emptied.

@@ -38,15 +38,15 @@ Public Class EditTests
     <Fact>
     Public Sub DeletesAreRefusedWhileAnActionUsesTheAttributeOrValue()
         Ui.NewProject()
-        Ui.AddAttribute("A", "Vollständig", "a1", "a2")
         Ui.AddAttribute("B", "Vollständig", "b1")
+        Ui.AddAttribute("A", "Vollständig", "a1", "a2")
         Ui.AddAction("Markiere", {"", "A", "=", "a1", "", ""})
         Dim listed As String() = Nothing
         Dim showListed = Ui.FormAnswer(Of ONE.frmError)(Sub(f)
                                                              listed = f.ListBoxObjects.Items.Cast(Of String).ToArray()
                                                              f.btnOK.PerformClick()
                                                          End Sub)
-        SelectRow("DataGridViewAttributes", 0)
+        SelectRow("DataGridViewAttributes", 1)
         Assert.Equal("HINWEIS: Attribut kann nicht gelöscht werden.", Ui.Press("toolStripButtonDelAttribute", showListed)(0))
         Assert.Equal({"Aktion 1"}, listed)
         SelectRow("DataGridViewValues", 0)
@@ -55,10 +55,11 @@ Public Class EditTests
 
         SelectRow("DataGridViewValues", 1)
         Ui.Press("toolStripButtonDelValue")
-        Assert.Equal({"a1"}, Ui.TreeTexts(0, 0, 0))
-        SelectRow("DataGridViewAttributes", 1)
+        Assert.Equal({"a1"}, Ui.TreeTexts(0, 0, 1))
+        SelectRow("DataGridViewAttributes", 0)
         Ui.Press("toolStripButtonDelAttribute")
         Assert.Equal({"A"}, Ui.TreeTexts(0, 0))
+        Assert.Equal("A", Ui.Cell("DataGridViewAttributes", 0, 0))
     End Sub
 
     <Fact>

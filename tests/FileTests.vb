@@ -146,6 +146,8 @@ Public Class FileTests
         Assert.Equal({"A"}, Ui.TreeTexts(0, 0))
         Ui.Press("ToolStripButtonProjectOpen", Ui.MsgBoxAnswer("No"))
         Assert.Equal({"A"}, Ui.TreeTexts(0, 0))
+        Assert.EndsWith("Wollen Sie trotzdem das Programm beenden?", Ui.Press("ToolStripMenuItemButtonQuit", Ui.MsgBoxAnswer("No"))(0))
+        Assert.True(Ui.OnUi(Function() Ui.Main.Visible))
         Ui.Press("ToolStripMenuItemNewProject", Ui.MsgBoxAnswer("Yes"))
         Assert.Empty(Ui.TreeTexts(0, 0))
     End Sub
