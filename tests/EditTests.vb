@@ -274,6 +274,16 @@ Public Class EditTests
         Ui.Press("RedoToolStripMenuItem")
         Assert.Equal({"Attribut 1"}, Ui.TreeTexts(0, 0))
 
+        ' Values and action lines go back too.
+        Ui.PasteValues("v1", "v2")
+        Ui.Press("ToolStripButtonUndo")
+        Assert.Empty(Ui.TreeTexts(0, 0, 0))
+        Ui.PasteValues("v1")
+        Ui.AddAction("Markiere", {"", "Attribut 1", "=", "v1", "", ""})
+        Ui.Press("ToolStripButtonUndo")
+        Assert.Equal({"Attribut 1 ="}, Ui.TreeTexts(0, 1, 0))
+        Assert.Equal("", GcRules(0)(0).ValueName)
+
         Ui.Run(Sub() Ui.Item(Of RichTextBox)("rtbComments").Text = "alt")
         Ui.Press("ToolStripButtonAddTimestamp")
         Ui.Press("ToolStripButtonUndo")
