@@ -125,12 +125,8 @@ Public Module Ui
                 g.CurrentCell = g(col, row)
             End Sub)
         Return Run(Sub()
-                       ' Under Mono the first combo box edit of a grid can end at once; a user then clicks the cell again.
-                       For attempt = 1 To 2
-                           g.CurrentCell = g(col, row)
-                           If g.BeginEdit(True) AndAlso g.EditingControl IsNot Nothing Then Exit For
-                       Next
-                       If g.EditingControl Is Nothing Then Throw New Exception($"{gridName}({col},{row}) cannot be edited: current {g.CurrentCell?.ColumnIndex},{g.CurrentCell?.RowIndex} edit mode {gbEditMode}")
+                       g.CurrentCell = g(col, row)
+                       If Not g.BeginEdit(True) OrElse g.EditingControl Is Nothing Then Throw New Exception($"{gridName}({col},{row}) cannot be edited: current {g.CurrentCell?.ColumnIndex},{g.CurrentCell?.RowIndex} edit mode {gbEditMode}")
                        Dim cb = TryCast(g.EditingControl, ComboBox)
                        If cb IsNot Nothing Then cb.SelectedItem = value Else g.EditingControl.Text = value
                        g.EndEdit()
