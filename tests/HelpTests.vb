@@ -26,11 +26,17 @@ Public Class HelpTests
     Public Sub TheHelpMenuListsTheShippedHelpFileAndShowsIt()
         Dim items = Ui.OnUi(Function() Ui.Item(Of ToolStripMenuItem)("ToolStripMenuItemHelp").DropDownItems.Cast(Of ToolStripItem).ToArray())
         Assert.Equal({"Kurzanleitung"}, items.Select(Function(i) i.Text).ToArray())
-        Dim shown = ""
-        Ui.Run(Sub() items(0).PerformClick(), Ui.FormAnswer(Of ONE.frmHelp)(Sub(f)
-                                                                                shown = f.Text & ": " & f.RichTextBox1.Text
-                                                                                f.Close()
-                                                                            End Sub))
+        ' The help window is not modal: click, read and close it in separate steps on the UI thread.
+        Dim help = Ui.OnUi(Function()
+                               items(0).PerformClick()
+                               Return Ui.Dialogs().OfType(Of ONE.frmHelp).Single()
+                           End Function)
+        Dim shown = Ui.OnUi(Function() help.Text & ": " & help.RichTextBox1.Text)
+        Ui.OnUi(Function()
+                    help.Close()
+                    Return help.Visible
+                End Function)
+        Assert.Empty(Ui.Dialogs())
         Assert.StartsWith("Kurzanleitung: ", shown)
         Assert.Contains("Attribute und Werte", shown)
     End Sub
