@@ -104,6 +104,7 @@ Public Class FileTests
         Directory.CreateDirectory(tmp)
         Using xvfb = Process.Start(New ProcessStartInfo("Xvfb", Display & " -screen 0 1280x1024x24") With {.UseShellExecute = False, .RedirectStandardError = True})
             Try
+                Ui.WaitFor(Function() If(XDo("getdisplaygeometry") = "", Nothing, "ready"), "the display " & Display)
                 For Each arg In {file, file & ".fehlt"}
                     Dim psi As New ProcessStartInfo("mono", $"""{GetType(ONE.FrmMain).Assembly.Location}"" ""{arg}""") With {.UseShellExecute = False}
                     psi.EnvironmentVariables("TMPDIR") = tmp
@@ -118,7 +119,7 @@ Public Class FileTests
                                 WaitForWindow("^Unbenannt 1.qon$")
                             End If
                         Finally
-                            program.Kill()
+                            If Not program.HasExited Then program.Kill()
                         End Try
                     End Using
                 Next
