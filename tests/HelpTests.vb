@@ -91,7 +91,7 @@ Public Class HelpTests
         IO.File.Delete(log)
         Environment.SetEnvironmentVariable("ONE_BROWSER_LOG", log)
         Ui.Press("ToolStripMenuItemBuyLicense")
-        Ui.WaitFor(Function() If(IO.File.Exists(log), "", Nothing), "the browser stand-in")
+        Ui.WaitFor(Function() If(IO.File.Exists(log) AndAlso IO.File.ReadAllText(log).EndsWith(vbLf), "", Nothing), "the browser stand-in")
         Assert.Equal({"http://license.example/lizenz-erwerben/"}, IO.File.ReadAllLines(log))
     End Sub
 End Class
