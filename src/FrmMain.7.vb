@@ -65,8 +65,9 @@ Partial Public Class FrmMain
 
         'header text änderung durchführen...
 
-        'nur wenn navigation durch tabs, or when the grid made its columns anew for the new data
-        'source (Mono does so every time, which drops the tags the header painting reads)
+        'nur wenn navigation durch tabs
+        ' Also when the grid made its columns anew for the new data source: Mono does so every time,
+        ' which drops the tags that the header painting reads.
         If bLoadFromDatabase OrElse dataGridViewResult.Columns(dataGridViewResult.ColumnCount - 1).Tag Is Nothing Then
 
             'methode 2 - iCnt für count, i für attribut, j für attribwert durchlaufen
