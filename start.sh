@@ -8,4 +8,4 @@ dotnet build "$root/src/ONE.vbproj" -nologo -v q >/dev/null
 python3 "$root/stubs/update-server/update_server.py" --port 8765 & server=$!
 trap 'kill $server' EXIT
 export MONO_IOMAP=all http_proxy=http://127.0.0.1:8765 PATH="$root/stubs/bin:$PATH"
-xvfb-run -a -s "-screen 0 1280x1024x24" mono "$root/src/bin/Debug/ONE.exe" "$@"
+xvfb-run -a -s "-screen 0 1920x1200x24" mono "$root/src/bin/Debug/ONE.exe" "$@"
