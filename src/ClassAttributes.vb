@@ -14,8 +14,14 @@ Public Class ClassAttributes
 	Public myCntValues As Integer = 0
 	Public NodeIsExpanded As Boolean = False
 
+    ''' <summary>
+    ''' The value list and its values are copied, so a snapshot keeps its values while the live
+    ''' attribute's values change.
+    ''' </summary>
     Public Function Clone() As Object Implements ICloneable.Clone
-        Return Me.MemberwiseClone
+        Dim attributeCopy As ClassAttributes = DirectCast(Me.MemberwiseClone, ClassAttributes)
+        attributeCopy.myValue = myValue.Select(Function(v) DirectCast(v.Clone, classValue)).ToList()
+        Return attributeCopy
     End Function
 
     Public Function addValue(ByVal value As classValue) As Integer

@@ -395,20 +395,21 @@ Partial Public Class FrmMain
 
     Private Shared Function Ellipsis(text As String, font As Font, maxSizeInPixels As Integer) As String
         Dim result = text
-        Dim g = New TextBox().CreateGraphics()
-        Dim width = Convert.ToInt32(g.MeasureString(result, font).Width)
-        ' Worked example: a 200 px text with a 100 px limit gives factor 0.5. A 40-character text
-        ' is cut to 20 - 3 = 17 characters plus "...", then measured again. Empty text measures 0
-        ' px wide, the factor becomes infinite and the text comes back unchanged.
-        Dim factor = Convert.ToDouble(maxSizeInPixels) / width
-        Dim iCount As Integer
-        ' The iteration cap of text.Length bounds the loop even if the shortened text never fits.
-        Do While factor < 1 And iCount < text.Length
-            result = result.Substring(0, Math.Max(0, Convert.ToInt32(result.Length * factor) - 3)) & "..."
-            width = Convert.ToInt32(g.MeasureString(result, font).Width)
-            factor = Convert.ToDouble(maxSizeInPixels) / width
-            iCount += 1
-        Loop
+        Using tb As New TextBox, g = tb.CreateGraphics()
+            Dim width = Convert.ToInt32(g.MeasureString(result, font).Width)
+            ' Worked example: a 200 px text with a 100 px limit gives factor 0.5. A 40-character text
+            ' is cut to 20 - 3 = 17 characters plus "...", then measured again. Empty text measures 0
+            ' px wide, the factor becomes infinite and the text comes back unchanged.
+            Dim factor = Convert.ToDouble(maxSizeInPixels) / width
+            Dim iCount As Integer
+            ' The iteration cap of text.Length bounds the loop even if the shortened text never fits.
+            Do While factor < 1 And iCount < text.Length
+                result = result.Substring(0, Math.Max(0, Convert.ToInt32(result.Length * factor) - 3)) & "..."
+                width = Convert.ToInt32(g.MeasureString(result, font).Width)
+                factor = Convert.ToDouble(maxSizeInPixels) / width
+                iCount += 1
+            Loop
+        End Using
         Return result
     End Function
 
@@ -465,13 +466,12 @@ Partial Public Class FrmMain
                     ToolStripButtonFilter2Rule.Enabled = False
                 End If
 
-                Dim mycmdFilter As New SQLiteCommand("SELECT COUNT(ID) AS CNTFILT FROM RESULT WHERE " & sColumn, ConnectionWork)
-                Dim myDreader As SQLiteDataReader = mycmdFilter.ExecuteReader()
-                While myDreader.Read()
-                    giPageMax = CInt(myDreader.Item(0).ToString)
-                    ToolStripStatusLabelCntFiltered.Text = giPageMax.ToString
-                End While
-                myDreader.Close()
+                Using mycmdFilter As New SQLiteCommand("SELECT COUNT(ID) AS CNTFILT FROM RESULT WHERE " & sColumn, ConnectionWork), myDreader As SQLiteDataReader = mycmdFilter.ExecuteReader()
+                    While myDreader.Read()
+                        giPageMax = CInt(myDreader.Item(0).ToString)
+                        ToolStripStatusLabelCntFiltered.Text = giPageMax.ToString
+                    End While
+                End Using
 
                 giNumberOfFilteredCombinations = giPageMax
                 giPageStart = 1

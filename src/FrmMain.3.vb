@@ -116,7 +116,7 @@ Partial Public Class FrmMain
         ' are removed.
         For iAttr_As_Integer = SplitContainerResult.Panel1.Controls.Count - 1 To 0 Step -1
             If TypeOf SplitContainerResult.Panel1.Controls(iAttr_As_Integer) Is ucCheckBoxList Then
-                SplitContainerResult.Panel1.Controls.RemoveAt(iAttr_As_Integer)
+                SplitContainerResult.Panel1.Controls(iAttr_As_Integer).Dispose()
             End If
         Next
         generatetable()
@@ -205,7 +205,7 @@ Partial Public Class FrmMain
     ''' index. With giPageMax 2500 and a start of 2001, the count is 2500 - 2001 + 1 = 500.
     ''' </summary>
     Private Sub ToolStripButtonNext1000_Click(sender As Object, e As EventArgs) Handles ToolStripButtonNext1000.Click
-        If giPageStart + giPageEnd >= giPageMax Or gbEditMode = True Then Exit Sub
+        If giPageStart + giPageEnd > giPageMax Or gbEditMode = True Then Exit Sub
         giPageStart += 1000
         If giPageStart + 1000 > giPageMax Then
             giPageEnd = giPageMax - giPageStart + 1
@@ -217,7 +217,7 @@ Partial Public Class FrmMain
 
     Public Sub removeFilterBlocks()
         For iFilter As Integer = SplitContainerResult.Panel1.Controls.Count - 1 To 0 Step -1
-            SplitContainerResult.Panel1.Controls.RemoveAt(iFilter)
+            SplitContainerResult.Panel1.Controls(iFilter).Dispose()
         Next
     End Sub
 
@@ -276,36 +276,40 @@ Partial Public Class FrmMain
         Me.Cursor = Cursors.WaitCursor
         Application.DoEvents()
 
-        If File.GetAttributes(gsDatabaseUser) <> FileAttributes.ReadOnly Then
-            ' The work database is copied only after saveAllAsync has been called.
+        ' A file removed since the last save is written anew.
+        If Not File.Exists(gsDatabaseUser) OrElse (File.GetAttributes(gsDatabaseUser) And FileAttributes.ReadOnly) = 0 Then
+            ' The work database is copied only after saveAllAsync has been called. A failed
+            ' database write was reported by the worker and leaves the user file as it is.
             saveAllAsync()
-            Try
-                ' The user file is deleted before it is rewritten. If the delete fails, the UI is
-                ' restored and the save is abandoned.
-                File.Delete(gsDatabaseUser)
-            Catch
-                Me.Enabled = True
-                Application.UseWaitCursor = False
-                Me.Cursor = Cursors.Default
-                toolStripStatusLabelStatus.Text = "Bereit"
-                MsgBox("Datei bzw. Verzeichnis ist schreibgeschützt.", MsgBoxStyle.Critical, Title:="Speichern nicht möglich")
-                Exit Sub
-            End Try
+            If Not _bSaveFailed Then
+                Try
+                    ' The user file is deleted before it is rewritten. If the delete, the copy or
+                    ' the compression fails, the UI is restored and the save is abandoned.
+                    File.Delete(gsDatabaseUser)
 
-            ' Compression reads a copy, not the work file held open by ConnectionWork. The copy is
-            ' removed afterwards.
-            File.Copy(gsDatabaseWork, gsDatabaseWork & "_")
-            Compress(New FileInfo(gsDatabaseWork & "_"), gsDatabaseUser)
-            File.Delete(gsDatabaseWork & "_")
+                    ' Compression reads a copy, not the work file held open by ConnectionWork. The
+                    ' copy is removed afterwards; one left over from an earlier save is replaced.
+                    File.Copy(gsDatabaseWork, gsDatabaseWork & "_", True)
+                    Compress(New FileInfo(gsDatabaseWork & "_"), gsDatabaseUser)
+                    File.Delete(gsDatabaseWork & "_")
+                Catch
+                    Me.Enabled = True
+                    Application.UseWaitCursor = False
+                    Me.Cursor = Cursors.Default
+                    toolStripStatusLabelStatus.Text = "Bereit"
+                    MsgBox("Datei bzw. Verzeichnis ist schreibgeschützt.", MsgBoxStyle.Critical, Title:="Speichern nicht möglich")
+                    Exit Sub
+                End Try
 
-            saveLastFiles(gsDatabaseUser)
-            getLastFiles()
+                saveLastFiles(gsDatabaseUser)
+                getLastFiles()
+                gbProjectModified = False
+            End If
 
             Me.Enabled = True
             Application.UseWaitCursor = False
             Me.Cursor = Cursors.Default
             toolStripStatusLabelStatus.Text = "Bereit"
-            gbProjectModified = False
         Else
             Me.Enabled = True
             Application.UseWaitCursor = False
@@ -338,15 +342,18 @@ Partial Public Class FrmMain
                     ' even when the save fails.
                     gsDatabaseUser = oSaveFileDialog.FileName
                     saveAllAsync()
-                    File.Copy(gsDatabaseWork, gsDatabaseWork & "_")
-                    Compress(New FileInfo(gsDatabaseWork & "_"), oSaveFileDialog.FileName)
-                    File.Delete(gsDatabaseWork & "_")
+                    ' A failed database write was reported by the worker; no file is written.
+                    If Not _bSaveFailed Then
+                        File.Copy(gsDatabaseWork, gsDatabaseWork & "_", True)
+                        Compress(New FileInfo(gsDatabaseWork & "_"), oSaveFileDialog.FileName)
+                        File.Delete(gsDatabaseWork & "_")
 
-                    saveLastFiles(gsDatabaseUser)
-                    getLastFiles()
-                    If andOpen Then OpenONEFile(gsDatabaseUser, False, False)
+                        saveLastFiles(gsDatabaseUser)
+                        getLastFiles()
+                        If andOpen Then OpenONEFile(gsDatabaseUser, False, False)
 
-                    gbProjectModified = False
+                        gbProjectModified = False
+                    End If
                     Me.Enabled = True
                     Me.Cursor = Cursors.Default
                     Application.UseWaitCursor = False

@@ -292,7 +292,7 @@ Partial Public Class FrmMain
                         End If
                         comboCell = dataGridViewRuleLines.Rows(e.RowIndex).Cells(4)
                         comboCell.Items.Clear()
-                        sValue = comboCell.Value.ToString
+                        sValue = CStr(comboCell.Value)
                         If IsNothing(sValue) Then sValue = ""
                         ' The count up to this row already subtracts the closing brackets in this
                         ' cell. Adding their length back gives how many brackets this cell may
@@ -557,7 +557,7 @@ Partial Public Class FrmMain
                 ' This only adds yellow. A cell turns white again only when its value changes.
                 For iRow = 0 To .Rows.Count - 1
                     For jCol = 1 To 3 ' Openbracket, Closedbracket, AndOr auslassen!
-                        If .Item(jCol, iRow).Value.ToString.Length = 0 Then
+                        If If(.Item(jCol, iRow).Value, "").ToString.Length = 0 Then
                             bError = True
                             .Item(jCol, iRow).Style.BackColor = Color.LightYellow
                         End If
@@ -698,10 +698,12 @@ Partial Public Class FrmMain
         toolStripProgressBar1.Value = e.ProgressPercentage
     End Sub
     ''' <summary>
-    ''' A failed save is only reported here, not retried.
+    ''' A failed save is only reported here, not retried; _bSaveFailed tells the caller of
+    ''' saveAllAsync not to write the project file.
     ''' </summary>
     Private Sub bw_SaveRunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs)
         'Hier sehen wie das Ergebnis vom Backend...
+        _bSaveFailed = Not IsNothing(e.Error)
         If Not IsNothing(e.Error) Then
             MsgBox("Fehler beim Speichern:" & Environment.NewLine & e.Error.Message, MsgBoxStyle.Exclamation, "Fehler")
         End If

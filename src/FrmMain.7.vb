@@ -748,8 +748,10 @@ Partial Public Class FrmMain
                 MsgBox(Err.Description, MsgBoxStyle.Exclamation, "Fehler")
                 toolStripStatusLabelStatus.Text = "Bereit"
                 Application.UseWaitCursor = False
+                package.Dispose()
                 Exit Sub
             End Try
+            package.Dispose()
 
             toolStripStatusLabelStatus.Text = "Bereit"
             Application.UseWaitCursor = False

@@ -184,8 +184,8 @@ Module Functions
                     sRule += rl.OpenBracket & dbText & " is null " & rl.ClosedBracket
 
                 ' A range is written as "every value outside the range is null". Example: values
-                ' 3, 5 and 7 with "> 5" give "E(3) is null AND E(5) is null". If no value falls
-                ' outside the range, the parentheses stay empty.
+                ' 3, 5 and 7 with "> 5" give "(E(3) is null AND E(5) is null)". If no value falls
+                ' outside the range, the condition is "(1 = 1 )", always true.
                 Case ">"
 
                     ' The attribute must be defined, because the index is used without a -1 check.
@@ -206,24 +206,24 @@ Module Functions
                     Else
                         IsNumeric = False
                     End If
-                    sRule = " WHERE ("
+                    sRule += rl.OpenBracket & "("
                     For idx1 = 0 To gcAttributes(iClassIndex).NumberOfValues - 1
                         If IsNumeric = True Then
                             If Val(gcAttributes(iClassIndex)(idx1).ValueName) <= Val(attText) Then
-                                If sRule <> " WHERE (" Then sRule += "AND "
+                                If Not sRule.EndsWith("(") Then sRule += "AND "
                                 sRule += String.Format("{0} is null ", GetDbResultField(rl.AttributeName, gcAttributes(iClassIndex)(idx1).ValueName))
                             End If
                         Else
                             ' Under Option Compare Text this is a case-insensitive alphabetical
                             ' comparison, so "10" sorts before "9".
                             If gcAttributes(iClassIndex)(idx1).ValueName <= attText Then
-                                If sRule <> " WHERE (" Then sRule += "AND "
+                                If Not sRule.EndsWith("(") Then sRule += "AND "
                                 sRule += String.Format("{0} is null ", GetDbResultField(rl.AttributeName, gcAttributes(iClassIndex)(idx1).ValueName))
                             End If
 
                         End If
                     Next
-                    sRule += ")"
+                    sRule += If(sRule.EndsWith("("), "1 = 1 ", "") & ")" & rl.ClosedBracket
 
                 Case "<"
                     iClassIndex = GetClassIndex(rl.AttributeName)
@@ -238,21 +238,21 @@ Module Functions
                     Else
                         IsNumeric = False
                     End If
-                    sRule = " WHERE ("
+                    sRule += rl.OpenBracket & "("
                     For idx1 = 1 To gcAttributes(iClassIndex).NumberOfValues
                         If IsNumeric = True Then
                             If Val(gcAttributes(iClassIndex)(idx1 - 1).ValueName) >= Val(attText) Then
-                                If sRule <> " WHERE (" Then sRule += "AND "
+                                If Not sRule.EndsWith("(") Then sRule += "AND "
                                 sRule = String.Format("{0}{1} is null ", sRule, GetDbResultField(rl.AttributeName, gcAttributes(iClassIndex)(idx1 - 1).ValueName))
                             End If
                         Else
                             If gcAttributes(iClassIndex)(idx1 - 1).ValueName >= attText Then
-                                If sRule <> " WHERE (" Then sRule += "AND "
+                                If Not sRule.EndsWith("(") Then sRule += "AND "
                                 sRule = String.Format("{0}{1} is null ", sRule, GetDbResultField(rl.AttributeName, gcAttributes(iClassIndex)(idx1 - 1).ValueName))
                             End If
                         End If
                     Next
-                    sRule += ")"
+                    sRule += If(sRule.EndsWith("("), "1 = 1 ", "") & ")" & rl.ClosedBracket
 
                 Case "<="
                     iClassIndex = GetClassIndex(rl.AttributeName)
@@ -268,22 +268,22 @@ Module Functions
                         IsNumeric = False
                     End If
 
-                    sRule = " WHERE ("
+                    sRule += rl.OpenBracket & "("
                     For idx1 = 1 To gcAttributes(iClassIndex).NumberOfValues
                         If IsNumeric = True Then
                             If Val(gcAttributes(iClassIndex)(idx1 - 1).ValueName) > Val(attText) Then
-                                If sRule <> " WHERE (" Then sRule += "AND "
+                                If Not sRule.EndsWith("(") Then sRule += "AND "
                                 sRule = String.Format("{0}{1} is null ", sRule, GetDbResultField(rl.AttributeName, gcAttributes(iClassIndex)(idx1 - 1).ValueName))
                             End If
                         Else
                             If gcAttributes(iClassIndex)(idx1 - 1).ValueName > attText Then
-                                If sRule <> " WHERE (" Then sRule += "AND "
+                                If Not sRule.EndsWith("(") Then sRule += "AND "
                                 sRule = String.Format("{0}{1} is null ", sRule, GetDbResultField(rl.AttributeName, gcAttributes(iClassIndex)(idx1 - 1).ValueName))
                             End If
 
                         End If
                     Next
-                    sRule += ")"
+                    sRule += If(sRule.EndsWith("("), "1 = 1 ", "") & ")" & rl.ClosedBracket
 
                 Case ">="
                     iClassIndex = GetClassIndex(rl.AttributeName)
@@ -298,23 +298,23 @@ Module Functions
                     Else
                         IsNumeric = False
                     End If
-                    sRule = " WHERE ("
+                    sRule += rl.OpenBracket & "("
                     For idx1 = 0 To gcAttributes(iClassIndex).NumberOfValues - 1
                         If IsNumeric = True Then
                             If Val(gcAttributes(iClassIndex)(idx1).ValueName) < Val(attText) Then
-                                If sRule <> " WHERE (" Then sRule += "AND "
+                                If Not sRule.EndsWith("(") Then sRule += "AND "
                                 sRule = String.Format("{0}{1} is null ", sRule, GetDbResultField(rl.AttributeName, gcAttributes(iClassIndex)(idx1).ValueName))
                             End If
                         Else
                             If gcAttributes(iClassIndex)(idx1).ValueName < attText Then
-                                If sRule <> " WHERE (" Then sRule += "AND "
+                                If Not sRule.EndsWith("(") Then sRule += "AND "
                                 sRule = String.Format("{0}{1} is null ", sRule, GetDbResultField(rl.AttributeName, gcAttributes(iClassIndex)(idx1).ValueName))
 
                             End If
 
                         End If
                     Next
-                    sRule += ")"
+                    sRule += If(sRule.EndsWith("("), "1 = 1 ", "") & ")" & rl.ClosedBracket
             End Select
 
             ' The connectors are stored as the German words UND and ODER. An empty connector marks

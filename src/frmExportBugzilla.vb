@@ -169,16 +169,17 @@ Public Class frmExportBugzilla
             ' The empty fields between commas keep each value at its fixed CSV position. Priority,
             ' status and category go out from txtPriority, txtCaseStatus and txtCategory despite
             ' the variable names. Each line ends with 1 and the case counter, which starts at 1.
+            ' A quote inside a quoted field is doubled.
             swFile.WriteLine(
-                cComma & sProduct & cComma & ",," _
+                cComma & sProduct.Replace(cComma, cComma & cComma) & cComma & ",," _
                 & cComma & sCreationDate & cComma & ",,," _
-                & cComma & sComponent & cComma & "," _
-                & cComma & sClassification & cComma & "," _
-                & cComma & sVersion & cComma & ",,," _
+                & cComma & sComponent.Replace(cComma, cComma & cComma) & cComma & "," _
+                & cComma & sClassification.Replace(cComma, cComma & cComma) & cComma & "," _
+                & cComma & sVersion.Replace(cComma, cComma & cComma) & cComma & ",,," _
                 & cComma & "00:00:00" & cComma & "," _
                 & cComma & "NO" & cComma & ",,,,,,,,,,," _
-                & cComma & sSteps & cComma & "," _
-                & cComma & sResults & cComma & "," _
+                & cComma & sSteps.Replace(cComma, cComma & cComma) & cComma & "," _
+                & cComma & sResults.Replace(cComma, cComma & cComma) & cComma & "," _
                 & cComma & sFormatDate & cComma & ",1," _
                 & iTestcase.ToString)
 

@@ -128,7 +128,7 @@ Public Class frmExportZeta
                 oWriteFile.WriteLine("<row>")
                 oWriteFile.WriteLine("<col name =" & cGanz_klar & "TestCase_ID" & cGanz_klar & ">" & sCombNR & "</col>")
                 oWriteFile.WriteLine("<col name =" & cGanz_klar & "TestCase_Title" & cGanz_klar & ">Ref. " & sCombNR & "</col>")
-                oWriteFile.WriteLine("<col name =" & cGanz_klar & "TestCase_DescriptionFullHtml" & cGanz_klar & ">TORLEMEX ONE - Referenz: " & sCombNR & " (Datei: " & gsDatabaseUser & ")</col>")
+                oWriteFile.WriteLine("<col name =" & cGanz_klar & "TestCase_DescriptionFullHtml" & cGanz_klar & ">TORLEMEX ONE - Referenz: " & sCombNR & " (Datei: " & Security.SecurityElement.Escape(gsDatabaseUser) & ")</col>")
                 oWriteFile.WriteLine("<col name =" & cGanz_klar & "TestVariant_Title" & cGanz_klar & ">Primäre Variante</col>")
                 oWriteFile.WriteLine("<col name =" & cGanz_klar & "TestVariant_DateModified" & cGanz_klar & ">" & sAktuellesDatum & "</col>")
                 ' CDATA keeps the <p> and <br> markup from being parsed as part of the XML table.
@@ -174,6 +174,7 @@ Public Class frmExportZeta
 
         Catch ex As Exception
 
+            oWriteFile.Close()
             Application.UseWaitCursor = False
 
             ProgressBar1.Visible = False

@@ -118,7 +118,7 @@ Partial Public Class FrmMain
         RefreshDGVAttributes()
         RefreshTreeview()
         treeViewClasses.ExpandAll()
-        giSelectedAttributeID = 0
+        DataGridViewAttributes.CurrentCell = DataGridViewAttributes(0, giSelectedAttributeID)
         gsSelectedAttributeName = gcAttributes(giSelectedAttributeID).AttributeName
         EnsureVisibleAttribute()
         ShowValues()
@@ -197,9 +197,6 @@ Partial Public Class FrmMain
         If gbEditMode = True Then
             Exit Sub
         End If
-        addUNDO(eJobElement.Attribute)
-        listREDO.Clear()
-        disableREDO()
         Dim iTmpSelIndex As Integer = -1
         If giNumberOfAttributes = 0 Then Exit Sub
 
@@ -234,6 +231,10 @@ Partial Public Class FrmMain
             ErrForm.ShowDialog(Me)
             Exit Sub
         End If
+        ' The undo entry is recorded only once the attribute is really deleted.
+        addUNDO(eJobElement.Attribute)
+        listREDO.Clear()
+        disableREDO()
         giNumberOfAttributes -= 1
         ResultIsUpToDate(False)
 
@@ -588,7 +589,7 @@ Partial Public Class FrmMain
                     Dim sNewValue As String = sName
                     For iRule As Integer = 0 To giNumberOfRules - 1
                         For iValue As Integer = 0 To GcRules(iRule).NumberOfRuleLines - 1
-                            If GcRules(iRule)(iValue).ValueName = sOldName Then
+                            If GcRules(iRule)(iValue).ValueName = sOldName AndAlso GcRules(iRule)(iValue).AttributeName = gcAttributes(giSelectedAttributeID).AttributeName Then
                                 GcRules(iRule)(iValue).ValueName = sNewValue
                                 With GcRules(iRule)(iValue)
                                     treeViewClasses.Nodes(0).Nodes(1).Nodes(iRule).Nodes(iValue).Text = Trim(.OpenBracket & .AttributeName & " " & .CompareOP & " " & .ValueName & .ClosedBracket & " " & .AndOrOP)

@@ -149,7 +149,10 @@ Partial Public Class FrmMain
             End If
 
         Catch ex As Exception
-            MsgBox("Fehlermeldung:" + Environment.NewLine + ex.Source, MsgBoxStyle.Critical, "Fehler beim Schreiben in die Datenbank")
+            ' Disposing the open transaction rolls it back. The error goes on to the worker's
+            ' completed handler, which reports it, and the callers stop.
+            transaction?.Dispose()
+            Throw
         End Try
 
 
@@ -312,7 +315,7 @@ Partial Public Class FrmMain
                 a = 0
                 ' Finds the sections from the first cell of each row. hop is the first condition
                 ' row, boz the last condition row, rol the first action row, and co the row before
-                ' the last empty first cell after the actions marker. Example: rows 0 header, 1
+                ' the first empty first cell after the actions marker. Example: rows 0 header, 1
                 ' "Bedingungen", 2-3 conditions, 4 "Aktionen", 5-6 actions give hop=2, boz=3,
                 ' rol=5, co=6.
                 For Each dtrRow In tblCsvFile.Rows
@@ -323,7 +326,7 @@ Partial Public Class FrmMain
                         boz = a - 1
                         rol = a + 1
                     End If
-                    If rol > 0 And dtrRow.Item(0).ToString = "" Then
+                    If rol > 0 And co = 0 And dtrRow.Item(0).ToString = "" Then
                         co = a - 1
                     End If
                     a += 1
@@ -400,6 +403,14 @@ Partial Public Class FrmMain
                     MsgBox("Bezeichnungen im Bedingungsteil dürfen nicht leer sein!", 48 + MsgBoxStyle.OkOnly, "Fehler im Bedingungsteil")
                     Exit Sub
                 End If
+                ' Attribute names are the key of table Attributes, so they must be unique too.
+                For a = 0 To anz_bed - 1
+                    If lstAttributes.FindIndex(Function(x) x.AttributeName = lstAttributes(a).AttributeName) <> a Then bErr = True
+                Next
+                If bErr Then
+                    MsgBox("Bezeichnungen im Bedingungsteil müssen eindeutig sein!", 48 + MsgBoxStyle.OkOnly, "Fehler im Bedingungsteil")
+                    Exit Sub
+                End If
 
                 ' Zuordnung Attribute und Werte
 
@@ -457,11 +468,16 @@ Partial Public Class FrmMain
                                         lstRules(a).AddRuleLine(tmpRuleLine)
                                 End Select
                             Next
+                            ' Don't-cares at the end of the column: its last line closes the bracket.
+                            If Not FirstRuleline Then
+                                lstRules(a)(lstRules(a).NumberOfRuleLines - 1).ClosedBracket = ")"
+                                lstRules(a)(lstRules(a).NumberOfRuleLines - 1).AndOrOP = "ODER"
+                            End If
                         End If
                     Next
 
                     ' discard And/Or from last RuleLine
-                    lstRules(a)(lstRules(a).NumberOfRuleLines - 1).AndOrOP = ""
+                    If lstRules(a).NumberOfRuleLines > 0 Then lstRules(a)(lstRules(a).NumberOfRuleLines - 1).AndOrOP = ""
 
                 Next
 
@@ -662,11 +678,14 @@ Partial Public Class FrmMain
         ' decompress into String
         Dim qbonefile As New FileInfo(gsDatabaseUser)
         ' By now the previous working database is closed and deleted, so a failed decompress
-        ' cannot fall back to it.
+        ' cannot fall back to it: a new project is opened instead, as for a missing file at the
+        ' start. The question about unsaved changes has been answered above.
         Try
             Decompress(qbonefile)
         Catch
             MsgBox("Datei ist fehlerhaft oder keine torlemexONE-Datei.", 48 + MsgBoxStyle.OkOnly, "Fehlerhafte Datei")
+            gbProjectModified = False
+            NewProject()
             Exit Sub
         End Try
 

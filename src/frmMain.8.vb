@@ -21,6 +21,7 @@ Partial Public Class FrmMain
     Private _iTreeviewSelectedRule As Integer = -1
     Private _iTreeviewSelectedRuleline As Integer = -1
     Private _bInvalidKey As Boolean = False
+    Private _bSaveFailed As Boolean = False
     Public listFields As New List(Of String)
     Public listValues As New List(Of Integer)
     Private listCheckListBox As New List(Of Integer)
@@ -78,11 +79,16 @@ Partial Public Class FrmMain
             If listUNDO.Count = 0 Then Exit Sub
             undoredoAction = listUNDO.Item(listUNDO.Count - 1)
             ' The opposite entry is created here, before anything below overwrites the current
-            ' state. The entry being restored is removed only at the end.
+            ' state, from the attribute or rule that the entry restores, not the one selected now.
+            ' The entry being restored is removed only at the end.
+            If undoredoAction.JobElement = eJobElement.Value Then giSelectedAttributeID = undoredoAction.iSelectedAttributeID
+            If undoredoAction.JobElement = eJobElement.Ruleline Then giSelectedRuleID = undoredoAction.iSelectedRuleID
             addREDO(undoredoAction.JobElement)
         Else
             If listREDO.Count = 0 Then Exit Sub
             undoredoAction = listREDO.Item(listREDO.Count - 1)
+            If undoredoAction.JobElement = eJobElement.Value Then giSelectedAttributeID = undoredoAction.iSelectedAttributeID
+            If undoredoAction.JobElement = eJobElement.Ruleline Then giSelectedRuleID = undoredoAction.iSelectedRuleID
             addUNDO(undoredoAction.JobElement)
         End If
 

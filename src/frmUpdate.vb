@@ -20,9 +20,9 @@ Public Class frmUpdate
             Me.Cursor = Cursors.WaitCursor
             lblLoad.Visible = True
             Application.DoEvents()
-            Dim wcMain As New WebClient
-            Call wcMain.DownloadFile("http://downloads.example/ONE/SetupONE.zip", txtFileName.Text & "/SetupOne.zip")
-            wcMain.Dispose()
+            Using wcMain As New WebClient
+                Call wcMain.DownloadFile("http://downloads.example/ONE/SetupONE.zip", txtFileName.Text & "/SetupOne.zip")
+            End Using
             lblLoad.Visible = False
             Me.Cursor = Cursors.Default
             MsgBox("Setup-Datei wurde erfolgreich geladen.", MsgBoxStyle.Information, "Information")

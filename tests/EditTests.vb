@@ -22,7 +22,9 @@ Public Class EditTests
     Public Sub AttributeAndValueEditsFollowIntoActionLinesAndTree()
         Ui.NewProject()
         Ui.AddAttribute("Farbe", "Vollständig", "rot", "grün")
+        Ui.AddAttribute("Stift", "Vollständig", "rot")
         Ui.AddAction("Markiere", {"", "Farbe", "=", "rot", "", ""})
+        Ui.AddAction("Markiere", {"", "Stift", "=", "rot", "", ""})
 
         Ui.EditCell("DataGridViewAttributes", 0, 0, "Colour")
         Ui.EditCell("DataGridViewAttributes", 1, 0, "Zufällig")
@@ -30,9 +32,11 @@ Public Class EditTests
         Ui.EditCell("DataGridViewValues", 0, 0, "red")
         Assert.Equal({"Colour", "2", "Hinweis"}, {gcAttributes(0).AttributeName, gcAttributes(0).RelevanceID.ToString, gcAttributes(0).Information})
         Assert.Equal({"Colour", "red"}, {GcRules(0)(0).AttributeName, GcRules(0)(0).ValueName})
-        Assert.Equal({"Colour"}, Ui.TreeTexts(0, 0))
+        Assert.Equal({"Colour", "Stift"}, Ui.TreeTexts(0, 0))
         Assert.Equal({"red", "grün"}, Ui.TreeTexts(0, 0, 0))
         Assert.Equal({"Colour = red"}, Ui.TreeTexts(0, 1, 0))
+        ' The value of the same name in the other attribute keeps its lines.
+        Assert.Equal({"Stift = rot"}, Ui.TreeTexts(0, 1, 1))
     End Sub
 
     <Fact>
@@ -288,6 +292,25 @@ Public Class EditTests
         Ui.Press("ToolStripButtonAddTimestamp")
         Ui.Press("ToolStripButtonUndo")
         Assert.Equal("alt", gsComment)
+
+        ' A change is undone and redone in its own attribute while another one is selected.
+        Ui.NewProject()
+        Ui.AddAttribute("A", "Vollständig", "a1")
+        Ui.AddAttribute("B", "Vollständig", "b1")
+        SelectRow("DataGridViewAttributes", 0)
+        Ui.PasteValues("a2")
+        SelectRow("DataGridViewAttributes", 1)
+        Ui.Press("ToolStripButtonUndo")
+        Ui.Press("ToolStripButtonRedo")
+        Assert.Equal({"a1", "a2"}, Ui.TreeTexts(0, 0, 0))
+        Assert.Equal({"b1"}, Ui.TreeTexts(0, 0, 1))
+
+        ' An attribute brought back by redo has the values it had then, not those pasted since.
+        Ui.EditCell("DataGridViewAttributes", 0, 0, "C")
+        Ui.Press("ToolStripButtonUndo")
+        Ui.PasteValues("a3")
+        Ui.Press("ToolStripButtonRedo")
+        Assert.Equal({"a1", "a2"}, gcAttributes(0).myValue.Select(Function(v) v.ValueName).ToArray())
     End Sub
 
     <Fact>

@@ -61,14 +61,14 @@ Public Class ExportTests
         Dim seen = Ui.Press("BugzillaTestopiaGenerierenToolStripMenuItem",
                             Ui.FormAnswer(Of ONE.frmExportBugzilla)(Sub(f)
                                                                         f.btnFileSelect.PerformClick()
-                                                                        f.txtProduct.Text = "Automat"
+                                                                        f.txtProduct.Text = "Auto""mat"
                                                                         f.btnOK.PerformClick()
                                                                     End Sub),
                             Ui.FileAnswer(file), Ui.MsgBoxAnswer("OK"), Ui.MsgBoxAnswer("OK"))
         Assert.Equal("Datei mit den Testfällen wurde erstellt.", seen(3))
         Dim lines = IO.File.ReadAllLines(file)
         Assert.Equal(4, lines.Length)
-        Assert.StartsWith("""Automat"",,""TORLEMEX ONE - Ref.1""", lines(0))
+        Assert.StartsWith("""Auto""""mat"",,""TORLEMEX ONE - Ref.1""", lines(0))
         Assert.Contains("""<ol><li>A = a1</li><li>B = b1</li></ol>"",""<ol><li>Aktion 1 {Info}</li></ol>""", lines(0))
         Assert.Contains("<li>Undefiniert {", lines(2))
         Assert.EndsWith(",1,4", lines(3))

@@ -33,8 +33,11 @@ Public Class FileTests
         Assert.Equal({"2", "Aktuell"}, {Ui.Text("ToolStripStatusLabelCntAll"), Ui.Text("ToolStripLabelRefreshNeeded")})
         Assert.False(gbProjectModified)
 
-        ' Saving again asks nothing; "Speichern unter..." writes the other file and opens it.
+        ' Saving again asks nothing, even with the file removed meanwhile and a copy left over from
+        ' an earlier save; "Speichern unter..." writes the other file and opens it.
         Ui.EditCell("DataGridViewAttributes", 2, 0, "neu")
+        IO.File.Delete(file)
+        IO.File.WriteAllText(gsDatabaseWork & "_", "")
         Ui.Press("ToolStripButtonSave")
         Dim other = Ui.NewFile("Kopie.qon")
         Ui.Press("ToolStripButtonSaveAs", Ui.FileAnswer(other))
@@ -136,6 +139,28 @@ Public Class FileTests
         IO.File.WriteAllText(file, "kein Projekt")
         Dim seen = Ui.Press("ToolStripButtonProjectOpen", Ui.FileAnswer(file), Ui.MsgBoxAnswer("OK"))
         Assert.Equal("Datei ist fehlerhaft oder keine torlemexONE-Datei.", seen(1))
+        ' The refused file does not become the project's file: the next save asks for a name.
+        Dim other = Ui.NewFile("danach.qon")
+        Ui.AddAttribute("A", "Vollständig")
+        Assert.Equal("Speichern unter...", Ui.Press("ToolStripButtonSave", Ui.FileAnswer(other))(0))
+        Assert.True(IO.File.Exists(other))
+    End Sub
+
+    <Fact>
+    Public Sub AFailedDatabaseWriteIsReportedAndTheNextSaveWorks()
+        Dim file = Ui.NewFile("Doppelt.qon")
+        Ui.NewProject()
+        Ui.AddAttribute("A", "Vollständig", "a1")
+        Ui.AddAttribute("B", "Vollständig", "b1")
+        Ui.EditCell("DataGridViewAttributes", 0, 1, "A")
+        Dim seen = Ui.Press("ToolStripButtonSaveAs", Ui.FileAnswer(file), Ui.MsgBoxAnswer("OK"))
+        Assert.StartsWith("Fehler beim Speichern:", seen(1))
+        Assert.False(IO.File.Exists(file))
+        Assert.True(gbProjectModified)
+
+        Ui.EditCell("DataGridViewAttributes", 0, 1, "C")
+        Ui.Press("ToolStripButtonSaveAs", Ui.FileAnswer(file))
+        Assert.Equal({"Doppelt.qon", "C"}, {Ui.OnUi(Function() Ui.Main.Text), gcAttributes(1).AttributeName})
     End Sub
 
     <Fact>

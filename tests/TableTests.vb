@@ -123,15 +123,16 @@ Public Class TableTests
     <Fact>
     Public Sub LargeTablesArePagedBy1000Rows()
         Ui.NewProject()
-        Ui.AddAttribute("A", "Vollständig", Enumerable.Range(1, 40).Select(Function(i) "a" & i).ToArray())
-        Ui.AddAttribute("B", "Vollständig", Enumerable.Range(1, 30).Select(Function(i) "b" & i).ToArray())
+        ' 13 x 77 = 1001 rows: the second page holds the last row alone.
+        Ui.AddAttribute("A", "Vollständig", Enumerable.Range(1, 13).Select(Function(i) "a" & i).ToArray())
+        Ui.AddAttribute("B", "Vollständig", Enumerable.Range(1, 77).Select(Function(i) "b" & i).ToArray())
         Ui.Calculate()
         Assert.Equal("1 - 1000", Ui.Text("ToolStripLabelRange"))
         Assert.Equal(1000, Ui.OnUi(Function() Ui.Item(Of DataGridView)("dataGridViewResult").RowCount))
 
         Ui.Press("ToolStripButtonNext1000")
-        Assert.Equal("1001 - 1200", Ui.Text("ToolStripLabelRange"))
-        Assert.Equal(200, Ui.OnUi(Function() Ui.Item(Of DataGridView)("dataGridViewResult").RowCount))
+        Assert.Equal("1001 - 1001", Ui.Text("ToolStripLabelRange"))
+        Assert.Equal(1, Ui.OnUi(Function() Ui.Item(Of DataGridView)("dataGridViewResult").RowCount))
         Assert.Equal("1001", Ui.OnUi(Function() Ui.Item(Of DataGridView)("dataGridViewResult")(0, 0).Value.ToString))
 
         Ui.Press("ToolStripButtonLast1000")
