@@ -306,18 +306,18 @@ Partial Public Class FrmMain
                 ' Rule lines that refer to the old attribute name are renamed so that the rules
                 ' keep pointing at this attribute.
                 If giNumberOfRules > 0 Then
-                    Dim iAttr As Integer = 0
+                    Dim iLine As Integer = 0
                     For iRule As Integer = 0 To giNumberOfRules - 1
-                        For iAttr = 0 To GcRules(iRule).NumberOfRuleLines - 1
-                            If GcRules(iRule)(iAttr).AttributeName = sOldValue Then
-                                GcRules(iRule)(iAttr).AttributeName = sNewValue
-                                With GcRules(iRule)(iAttr)
+                        For iLine = 0 To GcRules(iRule).NumberOfRuleLines - 1
+                            If GcRules(iRule)(iLine).AttributeName = sOldValue Then
+                                GcRules(iRule)(iLine).AttributeName = sNewValue
+                                With GcRules(iRule)(iLine)
                                     ' The tree text is rebuilt in one fixed format. For example
                                     ' "(" & "A" & " " & "=" & " " & "x" & ")" & " " & "AND" gives
                                     ' "(A = x) AND". Trim drops the trailing space when AndOrOP is
                                     ' empty. The value rename below builds the same string, so
                                     ' both must change together.
-                                    treeViewClasses.Nodes(0).Nodes(1).Nodes(iRule).Nodes(iAttr).Text = Trim(.OpenBracket & .AttributeName & " " & .CompareOP & " " & .ValueName & .ClosedBracket & " " & .AndOrOP)
+                                    treeViewClasses.Nodes(0).Nodes(1).Nodes(iRule).Nodes(iLine).Text = Trim(.OpenBracket & .AttributeName & " " & .CompareOP & " " & .ValueName & .ClosedBracket & " " & .AndOrOP)
                                 End With
 
                             End If
@@ -350,14 +350,14 @@ Partial Public Class FrmMain
 
     End Sub
     Sub RefreshDGVAttributes()
-        Dim iCombo As DataGridViewComboBoxColumn = DataGridViewAttributes.Columns(1)
+        Dim dgvCmb As DataGridViewComboBoxColumn = DataGridViewAttributes.Columns(1)
         DataGridViewAttributes.Rows.Clear()
         ' The three choices are added only when the column is empty, so repeated refreshes do not
         ' duplicate them.
-        If iCombo.Items.Count = 0 Then
-            iCombo.Items.Add("Vollständig")
-            iCombo.Items.Add("Sequentiell")
-            iCombo.Items.Add("Zufällig")
+        If dgvCmb.Items.Count = 0 Then
+            dgvCmb.Items.Add("Vollständig")
+            dgvCmb.Items.Add("Sequentiell")
+            dgvCmb.Items.Add("Zufällig")
         End If
         ' The rows are always rebuilt from gcAttributes, so the grid row index equals the list
         ' index.
@@ -588,11 +588,11 @@ Partial Public Class FrmMain
                     ' Die Bezeichnungen der Regelzeilen austauschen
                     Dim sNewValue As String = sName
                     For iRule As Integer = 0 To giNumberOfRules - 1
-                        For iValue As Integer = 0 To GcRules(iRule).NumberOfRuleLines - 1
-                            If GcRules(iRule)(iValue).ValueName = sOldName AndAlso GcRules(iRule)(iValue).AttributeName = gcAttributes(giSelectedAttributeID).AttributeName Then
-                                GcRules(iRule)(iValue).ValueName = sNewValue
-                                With GcRules(iRule)(iValue)
-                                    treeViewClasses.Nodes(0).Nodes(1).Nodes(iRule).Nodes(iValue).Text = Trim(.OpenBracket & .AttributeName & " " & .CompareOP & " " & .ValueName & .ClosedBracket & " " & .AndOrOP)
+                        For iLine As Integer = 0 To GcRules(iRule).NumberOfRuleLines - 1
+                            If GcRules(iRule)(iLine).ValueName = sOldName AndAlso GcRules(iRule)(iLine).AttributeName = gcAttributes(giSelectedAttributeID).AttributeName Then
+                                GcRules(iRule)(iLine).ValueName = sNewValue
+                                With GcRules(iRule)(iLine)
+                                    treeViewClasses.Nodes(0).Nodes(1).Nodes(iRule).Nodes(iLine).Text = Trim(.OpenBracket & .AttributeName & " " & .CompareOP & " " & .ValueName & .ClosedBracket & " " & .AndOrOP)
                                 End With
                             End If
                         Next

@@ -19,7 +19,7 @@ Partial Public Class FrmMain
 
         Dim sAttrName As String = ""
         Dim sValueName As String = ""
-        Dim iAttr_As_Integer As Integer = 0
+        Dim iAttr As Integer = 0
         Dim iValue As Integer = 0
         Dim bExit_Loop As Boolean = False
         Dim sCompareOP As String = ""
@@ -70,7 +70,7 @@ Partial Public Class FrmMain
                     ' The header code minus its first character is parsed with Val, and +1 makes
                     ' it a 1-based flat index over all values of all attributes in list order.
                     Dim gInd As Integer = Val(getElementECodeFromHeader(ctl.Tag.ToString).Remove(0, 1)) + 1
-                    iAttr_As_Integer = 0
+                    iAttr = 0
                     iValue = gInd
 
                     bExit_Loop = False
@@ -78,9 +78,9 @@ Partial Public Class FrmMain
                     ' With attributes of 3 and 4 values, index 5 becomes value 2 of the second
                     ' attribute. The index must not exceed the total number of values.
                     Do Until bExit_Loop = True
-                        If iValue <= gcAttributes(iAttr_As_Integer).NumberOfValues Then
-                            sAttrName = gcAttributes(iAttr_As_Integer).AttributeName
-                            sValueName = gcAttributes(iAttr_As_Integer)(iValue - 1).ValueName
+                        If iValue <= gcAttributes(iAttr).NumberOfValues Then
+                            sAttrName = gcAttributes(iAttr).AttributeName
+                            sValueName = gcAttributes(iAttr)(iValue - 1).ValueName
                             oClassRuleLines.OpenBracket = ""
                             oClassRuleLines.AttributeName = sAttrName
                             oClassRuleLines.CompareOP = sCompareOP
@@ -97,8 +97,8 @@ Partial Public Class FrmMain
                             GcRules(giNumberOfRules - 1).AddRuleLine(oClassRuleLines)
                             bExit_Loop = True
                         Else
-                            iValue -= gcAttributes(iAttr_As_Integer).NumberOfValues
-                            iAttr_As_Integer += 1
+                            iValue -= gcAttributes(iAttr).NumberOfValues
+                            iAttr += 1
                         End If
                     Loop
                 End If
@@ -114,9 +114,9 @@ Partial Public Class FrmMain
 
         ' Removing from the end keeps the remaining indices valid. Only the checkbox filter blocks
         ' are removed.
-        For iAttr_As_Integer = SplitContainerResult.Panel1.Controls.Count - 1 To 0 Step -1
-            If TypeOf SplitContainerResult.Panel1.Controls(iAttr_As_Integer) Is ucCheckBoxList Then
-                SplitContainerResult.Panel1.Controls(iAttr_As_Integer).Dispose()
+        For iAttr = SplitContainerResult.Panel1.Controls.Count - 1 To 0 Step -1
+            If TypeOf SplitContainerResult.Panel1.Controls(iAttr) Is ucCheckBoxList Then
+                SplitContainerResult.Panel1.Controls(iAttr).Dispose()
             End If
         Next
         generatetable()
@@ -374,10 +374,10 @@ Partial Public Class FrmMain
     End Sub
 
     Private Sub TreeViewClasses_DrawNode(sender As Object, e As System.Windows.Forms.DrawTreeNodeEventArgs) Handles treeViewClasses.DrawNode
-        Dim iRuleType As Integer = GetRuleDefinitionIndexByRuleName(e.Node.Text)
+        Dim iRuleIndex As Integer = GetRuleDefinitionIndexByRuleName(e.Node.Text)
         Dim iAction As Integer = 1 '--> Filter
-        If iRuleType <> -1 Then
-            If GcRules(iRuleType).Action = 0 Then
+        If iRuleIndex <> -1 Then
+            If GcRules(iRuleIndex).Action = 0 Then
                 ' Under Option Compare Text this comparison ignores case. Only rules with Action 0
                 ' under the rules header are drawn in dark red.
                 If e.Node.Parent.Text = "Regelwerk Aktionen  " Then

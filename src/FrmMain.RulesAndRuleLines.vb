@@ -597,7 +597,7 @@ Partial Public Class FrmMain
     End Function
 
     Private Function CountBracketsStillOpen(Optional ByVal iUntilRow As Integer = -1) As Integer
-        Dim iRow, iTempForForx, iTempForBackslashx As Integer
+        Dim iRow, iOpenBr, iClosedBr As Integer
 
         ' An empty grid counts as 0 open brackets.
         If dataGridViewRuleLines.Rows.Count = 0 Then
@@ -607,20 +607,20 @@ Partial Public Class FrmMain
         If iUntilRow = -1 Then
             iUntilRow = dataGridViewRuleLines.CurrentRow.Index
         End If
-        iTempForForx = 0
-        iTempForBackslashx = 0
+        iOpenBr = 0
+        iClosedBr = 0
         ' This counts characters, not parentheses, up to and including iUntilRow. Example: "(("
         ' and ")" give 1.
         For iRow = 0 To iUntilRow
             If Not IsNothing(dataGridViewRuleLines.Item(0, iRow).Value) Then
-                iTempForForx = iTempForForx + dataGridViewRuleLines.Item(0, iRow).Value.ToString.Length
+                iOpenBr = iOpenBr + dataGridViewRuleLines.Item(0, iRow).Value.ToString.Length
             End If
             If Not IsNothing(dataGridViewRuleLines.Item(4, iRow).Value) Then
-                iTempForBackslashx = iTempForBackslashx + dataGridViewRuleLines.Item(4, iRow).Value.ToString.Length
+                iClosedBr = iClosedBr + dataGridViewRuleLines.Item(4, iRow).Value.ToString.Length
             End If
         Next
 
-        CountBracketsStillOpen = iTempForForx - iTempForBackslashx
+        CountBracketsStillOpen = iOpenBr - iClosedBr
     End Function
 
     Private Function checkBracketsAreOK() As Boolean

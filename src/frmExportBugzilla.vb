@@ -57,15 +57,15 @@ Public Class frmExportBugzilla
         Dim sResult As String
         Dim sName As String
         Dim sProduct As String
-        Dim sClassification As String
-        Dim sComponent As String
-        Dim sVersion As String
+        Dim sPriority As String
+        Dim sCaseStatus As String
+        Dim sCategory As String
         Dim sDefaultTester As String
-        Dim sCreationDate As String
+        Dim sReference As String
 
         Dim oDate As System.DateTime = DateTime.Now
         Dim sFormatDate As String
-        Dim cComma As Char
+        Dim cQuote As Char
 
         Dim iTestcase As Integer
         Dim sSteps As String
@@ -74,7 +74,7 @@ Public Class frmExportBugzilla
         Dim swFile As StreamWriter
 
         sFormatDate = oDate.ToString("yyyy-MM-dd HH:mm:ss")
-        cComma = ControlChars.Quote
+        cQuote = ControlChars.Quote
 
         iTestcase = 0
         sSteps = ""
@@ -84,9 +84,9 @@ Public Class frmExportBugzilla
         swFile = New StreamWriter(sFilename, False)
 
         sProduct = txtProduct.Text
-        sClassification = txtPriority.Text
-        sComponent = txtCaseStatus.Text
-        sVersion = txtCategory.Text
+        sPriority = txtPriority.Text
+        sCaseStatus = txtCaseStatus.Text
+        sCategory = txtCategory.Text
         sDefaultTester = txtDefaultTester.Text
 
         ' werfe alle Felder in Liste 
@@ -132,8 +132,7 @@ Public Class frmExportBugzilla
         While readerResults.Read = True
 
             sName = readerResults.Item(0).ToString
-            ' This holds a reference text built from the case name, not a date.
-            sCreationDate = "TORLEMEX ONE - Ref." & sName
+            sReference = "TORLEMEX ONE - Ref." & sName
 
             ' Testschritte zusammenbauen
             sSteps = "<ol>"
@@ -166,21 +165,20 @@ Public Class frmExportBugzilla
             ' Testfall zusammengestellt, jetzt in Datei schreiben
             iTestcase = iTestcase + 1
 
-            ' The empty fields between commas keep each value at its fixed CSV position. Priority,
-            ' status and category go out from txtPriority, txtCaseStatus and txtCategory despite
-            ' the variable names. Each line ends with 1 and the case counter, which starts at 1.
-            ' A quote inside a quoted field is doubled.
+            ' The empty fields between commas keep each value at its fixed CSV position. Each line
+            ' ends with 1 and the case counter, which starts at 1. A quote inside a quoted field is
+            ' doubled.
             swFile.WriteLine(
-                cComma & sProduct.Replace(cComma, cComma & cComma) & cComma & ",," _
-                & cComma & sCreationDate & cComma & ",,," _
-                & cComma & sComponent.Replace(cComma, cComma & cComma) & cComma & "," _
-                & cComma & sClassification.Replace(cComma, cComma & cComma) & cComma & "," _
-                & cComma & sVersion.Replace(cComma, cComma & cComma) & cComma & ",,," _
-                & cComma & "00:00:00" & cComma & "," _
-                & cComma & "NO" & cComma & ",,,,,,,,,,," _
-                & cComma & sSteps.Replace(cComma, cComma & cComma) & cComma & "," _
-                & cComma & sResults.Replace(cComma, cComma & cComma) & cComma & "," _
-                & cComma & sFormatDate & cComma & ",1," _
+                cQuote & sProduct.Replace(cQuote, cQuote & cQuote) & cQuote & ",," _
+                & cQuote & sReference & cQuote & ",,," _
+                & cQuote & sCaseStatus.Replace(cQuote, cQuote & cQuote) & cQuote & "," _
+                & cQuote & sPriority.Replace(cQuote, cQuote & cQuote) & cQuote & "," _
+                & cQuote & sCategory.Replace(cQuote, cQuote & cQuote) & cQuote & ",,," _
+                & cQuote & "00:00:00" & cQuote & "," _
+                & cQuote & "NO" & cQuote & ",,,,,,,,,,," _
+                & cQuote & sSteps.Replace(cQuote, cQuote & cQuote) & cQuote & "," _
+                & cQuote & sResults.Replace(cQuote, cQuote & cQuote) & cQuote & "," _
+                & cQuote & sFormatDate & cQuote & ",1," _
                 & iTestcase.ToString)
 
         End While

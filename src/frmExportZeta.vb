@@ -54,7 +54,7 @@ Public Class frmExportZeta
         Dim sResults As String
         ' Taken once, so every row carries the same modification timestamp.
         Dim sAktuellesDatum As String = DateTime.Now.ToString("dd.MM.yyyy HH:mm")
-        Dim cGanz_klar As Char = Chr(34)
+        Dim cQuote As Char = Chr(34)
         Dim sZusatzInfo As String = ""
 
         'Datei zum Schreiben öffnen       
@@ -126,13 +126,13 @@ Public Class frmExportZeta
                 sCombNR = SqlReader.Item(0).ToString()
 
                 oWriteFile.WriteLine("<row>")
-                oWriteFile.WriteLine("<col name =" & cGanz_klar & "TestCase_ID" & cGanz_klar & ">" & sCombNR & "</col>")
-                oWriteFile.WriteLine("<col name =" & cGanz_klar & "TestCase_Title" & cGanz_klar & ">Ref. " & sCombNR & "</col>")
-                oWriteFile.WriteLine("<col name =" & cGanz_klar & "TestCase_DescriptionFullHtml" & cGanz_klar & ">TORLEMEX ONE - Referenz: " & sCombNR & " (Datei: " & Security.SecurityElement.Escape(gsDatabaseUser) & ")</col>")
-                oWriteFile.WriteLine("<col name =" & cGanz_klar & "TestVariant_Title" & cGanz_klar & ">Primäre Variante</col>")
-                oWriteFile.WriteLine("<col name =" & cGanz_klar & "TestVariant_DateModified" & cGanz_klar & ">" & sAktuellesDatum & "</col>")
+                oWriteFile.WriteLine("<col name =" & cQuote & "TestCase_ID" & cQuote & ">" & sCombNR & "</col>")
+                oWriteFile.WriteLine("<col name =" & cQuote & "TestCase_Title" & cQuote & ">Ref. " & sCombNR & "</col>")
+                oWriteFile.WriteLine("<col name =" & cQuote & "TestCase_DescriptionFullHtml" & cQuote & ">TORLEMEX ONE - Referenz: " & sCombNR & " (Datei: " & Security.SecurityElement.Escape(gsDatabaseUser) & ")</col>")
+                oWriteFile.WriteLine("<col name =" & cQuote & "TestVariant_Title" & cQuote & ">Primäre Variante</col>")
+                oWriteFile.WriteLine("<col name =" & cQuote & "TestVariant_DateModified" & cQuote & ">" & sAktuellesDatum & "</col>")
                 ' CDATA keeps the <p> and <br> markup from being parsed as part of the XML table.
-                oWriteFile.WriteLine("<col name =" & cGanz_klar & "TestVariant_ExpectedResultsFullHtml" & cGanz_klar & "><![CDATA[")
+                oWriteFile.WriteLine("<col name =" & cQuote & "TestVariant_ExpectedResultsFullHtml" & cQuote & "><![CDATA[")
 
                 sResults = "<p>"
                 ' Rule columns follow the field columns. With 5 field columns and 3 rules plus the
@@ -145,7 +145,7 @@ Public Class frmExportZeta
                 sResults = sResults & "</p>" & "]]></col>"
                 oWriteFile.WriteLine(sResults)
 
-                oWriteFile.WriteLine("<col name =" & cGanz_klar & "TestVariant_TestStepsFullHtml" & cGanz_klar & "><![CDATA[")
+                oWriteFile.WriteLine("<col name =" & cQuote & "TestVariant_TestStepsFullHtml" & cQuote & "><![CDATA[")
 
                 sSteps = "<p>"
                 For i = 1 To lFields.Count
