@@ -7,21 +7,17 @@ Public Class ClassRules
     ''' rule's lines are edited.
     ''' </summary>
     Public Function Clone() As Object
-        Dim objCopy As Object = Nothing
-
         Try
             Dim ruleCopy As ClassRules = DirectCast(Me.MemberwiseClone, ClassRules)
             ruleCopy.myRuleLines = New List(Of ClassRuleLines)
             For Each item As ClassRuleLines In myRuleLines
                 ruleCopy.myRuleLines.Add(DirectCast(item.Clone, ClassRuleLines))
             Next
-            objCopy = ruleCopy
+            Return ruleCopy
 
         Catch ex As Exception
             Throw (ex)
         End Try
-
-        Return objCopy
     End Function
     Private myAction As Integer
     Private myInformation As String

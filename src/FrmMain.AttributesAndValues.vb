@@ -225,7 +225,7 @@ Partial Public Class FrmMain
                 ErrForm.LabelInfotext.Text = "Das Attribut ist Bestandteil folgender Regeln:"
             End If
             For i As Integer = 0 To sRuleList.Count - 1
-                ErrForm.ListBoxObjects.Items.Add(sRuleList(i).ToString)
+                ErrForm.ListBoxObjects.Items.Add(sRuleList(i))
             Next
 
             ErrForm.ShowDialog(Me)
@@ -479,7 +479,7 @@ Partial Public Class FrmMain
                 ErrForm.LabelInfotext.Text = "Der Wert ist Bestandteil folgender Regeln:"
             End If
             For i As Integer = 0 To sRuleList.Count - 1
-                ErrForm.ListBoxObjects.Items.Add(sRuleList.Item(i).ToString)
+                ErrForm.ListBoxObjects.Items.Add(sRuleList.Item(i))
             Next
 
             ErrForm.ShowDialog(Me)
@@ -586,11 +586,10 @@ Partial Public Class FrmMain
                 treeViewClasses.Nodes(0).Nodes(0).Nodes(giSelectedAttributeID).Nodes(e.RowIndex).ToolTipText = sInfo
                 If e.ColumnIndex = 0 Then
                     ' Die Bezeichnungen der Regelzeilen austauschen
-                    Dim sNewValue As String = sName
                     For iRule As Integer = 0 To giNumberOfRules - 1
                         For iLine As Integer = 0 To GcRules(iRule).NumberOfRuleLines - 1
                             If GcRules(iRule)(iLine).ValueName = sOldName AndAlso GcRules(iRule)(iLine).AttributeName = gcAttributes(giSelectedAttributeID).AttributeName Then
-                                GcRules(iRule)(iLine).ValueName = sNewValue
+                                GcRules(iRule)(iLine).ValueName = sName
                                 With GcRules(iRule)(iLine)
                                     treeViewClasses.Nodes(0).Nodes(1).Nodes(iRule).Nodes(iLine).Text = Trim(.OpenBracket & .AttributeName & " " & .CompareOP & " " & .ValueName & .ClosedBracket & " " & .AndOrOP)
                                 End With
@@ -756,7 +755,7 @@ Partial Public Class FrmMain
         Select Case e.ColumnIndex
             Case 0
                 GcRules(e.RowIndex).RuleName = dataGridViewRules.Item(0, e.RowIndex).Value.ToString
-                treeViewClasses.Nodes(0).Nodes(1).Nodes(e.RowIndex).Text = GcRules(e.RowIndex).RuleName.ToString
+                treeViewClasses.Nodes(0).Nodes(1).Nodes(e.RowIndex).Text = GcRules(e.RowIndex).RuleName
             Case 1
                 sNewValue = dataGridViewRules.Item(1, e.RowIndex).Value.ToString
                 ' Anything other than "Markiere" stores Action 0, which is shown as "Lösche".

@@ -224,7 +224,7 @@ Partial Public Class FrmMain
             BaseFileFull = dialogOpen.FileName               ' full path incl. filename
             ' Mid is 1-based, so this checks the fourth character from the end. Example: "tab.csv"
             ' has length 7, Mid at position 4 is ".", and the name becomes "tab".
-            BaseFileName = New FileInfo(dialogOpen.FileName).Name.ToString ' only filename
+            BaseFileName = New FileInfo(dialogOpen.FileName).Name ' only filename
             ' remove extension
             If Mid(BaseFileName, BaseFileName.Length - 3, 1) = "." Then BaseFileName = Strings.Left(BaseFileName, BaseFileName.Length - 4)
         End If

@@ -628,7 +628,6 @@ Partial Public Class FrmMain
         Dim iRow As Integer
         Dim iOpenBr As Integer = 0
         Dim iClosedBr As Integer = 0
-        Dim iDiff As Integer = 0
 
         If dataGridViewRuleLines.Rows.Count = 0 Then
             Return True
@@ -639,8 +638,7 @@ Partial Public Class FrmMain
             iOpenBr = iOpenBr + GcRules(giSelectedRuleID).Item(iRow).OpenBracket.Length
             iClosedBr = iClosedBr + GcRules(giSelectedRuleID).Item(iRow).ClosedBracket.Length
         Next
-        iDiff = iOpenBr - iClosedBr
-        Return iDiff = 0
+        Return iOpenBr = iClosedBr
     End Function
 
     Public Sub RefreshDGVRules(Optional ByVal RefreshRuleLines As Boolean = False)

@@ -400,13 +400,13 @@ Partial Public Class FrmMain
             ' Worked example: a 200 px text with a 100 px limit gives factor 0.5. A 40-character text
             ' is cut to 20 - 3 = 17 characters plus "...", then measured again. Empty text measures 0
             ' px wide, the factor becomes infinite and the text comes back unchanged.
-            Dim factor = Convert.ToDouble(maxSizeInPixels) / width
+            Dim factor = maxSizeInPixels / width
             Dim iCount As Integer
             ' The iteration cap of text.Length bounds the loop even if the shortened text never fits.
             Do While factor < 1 And iCount < text.Length
                 result = result.Substring(0, Math.Max(0, Convert.ToInt32(result.Length * factor) - 3)) & "..."
                 width = Convert.ToInt32(g.MeasureString(result, font).Width)
-                factor = Convert.ToDouble(maxSizeInPixels) / width
+                factor = maxSizeInPixels / width
                 iCount += 1
             Loop
         End Using

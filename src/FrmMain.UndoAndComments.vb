@@ -297,14 +297,13 @@ Partial Public Class FrmMain
     ''' </summary>
     Private Sub ToolStripComboBoxRuleADD_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripComboBoxRuleADD.Click
         Dim iTemp As Integer = 0
-        Dim iNumberOfRules As Integer = giNumberOfRules
         'Stopp, wenn Anzahl <2
         If giNumberOfRules < 2 Then Exit Sub
 
         ToolStripMenuItemADDAND.DropDownItems.Clear()
         ToolStripMenuItemADDOR.DropDownItems.Clear()
 
-        For i = 0 To iNumberOfRules - 1 Step +1
+        For i = 0 To giNumberOfRules - 1 Step +1
             If i <> giSelectedRuleID Then
                 ToolStripMenuItemADDAND.DropDownItems.Add(GcRules(i).RuleName)
                 ' The Tag carries the rule index as a string. AddRuleAND_Click and AddRuleOR_Click
@@ -513,7 +512,7 @@ Partial Public Class FrmMain
         addUNDO(eJobElement.Comment)
         ' Collapsing the selection to the caret makes the timestamp insert there instead of
         ' replacing selected text.
-        rtbComments.Select(CInt(rtbComments.SelectionStart), CInt(0))
+        rtbComments.Select(rtbComments.SelectionStart, 0)
         ' The long date and time formats follow the current culture.
         rtbComments.SelectedText = "[" & FormatDateTime(Now, DateFormat.LongDate) & "-" & FormatDateTime(Now, DateFormat.LongTime) & "] "
     End Sub
@@ -566,10 +565,8 @@ Partial Public Class FrmMain
             disableREDO()
             ResultIsUpToDate(False)
             Dim NewAttribute As New ClassAttributes
-            Dim sName As String = ""
-            sName = Temp
             With NewAttribute
-                .AttributeName = sName
+                .AttributeName = Temp
                 .RelevanceID = 0
                 .Information = ""
             End With
@@ -578,7 +575,7 @@ Partial Public Class FrmMain
             giNumberOfAttributes = giNumberOfAttributes + 1
             gcAttributes.Add(NewAttribute)
             giSelectedAttributeID = giNumberOfAttributes - 1
-            treeViewClasses.Nodes(0).Nodes(0).Nodes.Add(sName)
+            treeViewClasses.Nodes(0).Nodes(0).Nodes.Add(Temp)
             treeViewClasses.Nodes(0).Nodes(0).Nodes(giSelectedAttributeID).Expand()
             With DataGridViewAttributes
                 .Rows.Add()

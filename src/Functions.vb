@@ -431,15 +431,13 @@ Module Functions
         Dim action As Integer
         Dim info As String
         Dim Actions As String = ""
-        Dim EA As SQLiteCommand
         Dim command As New SQLiteCommand(ConnectionWork)
         ' The table is dropped and rebuilt on every save, so it mirrors the grid exactly. Name is
         ' the primary key, so two grid rows with the same name make the insert fail.
         command.CommandText = String.Format("DROP TABLE IF EXISTS Rules")
-        EA = command
-        EA.ExecuteNonQuery()
-        EA.CommandText = "CREATE TABLE Rules (RuleID integer, Name varchar(100) not null primary key, ActionID integer, Info varchar(255))"
-        EA.ExecuteNonQuery()
+        command.ExecuteNonQuery()
+        command.CommandText = "CREATE TABLE Rules (RuleID integer, Name varchar(100) not null primary key, ActionID integer, Info varchar(255))"
+        command.ExecuteNonQuery()
         For idx As Integer = 0 To FrmMain.dataGridViewRules.RowCount - 1
             ' Only the exact action text "Markiere" maps to 1; any other text is stored as 2.
             If FrmMain.dataGridViewRules.Rows(idx).Cells(1).Value.ToString() = "Markiere" Then
@@ -453,14 +451,14 @@ Module Functions
                 info = FrmMain.dataGridViewRules.Rows(idx).Cells(2).Value.ToString()
             End If
             Actions = FrmMain.dataGridViewRules.Rows(idx).Cells(0).Value.ToString()
-            EA.CommandText = "INSERT INTO Rules (RuleID,Name,ActionID,Info) values (@RuleID,@Name,@ActionID,@Info)"
-            EA.Parameters.Clear()
+            command.CommandText = "INSERT INTO Rules (RuleID,Name,ActionID,Info) values (@RuleID,@Name,@ActionID,@Info)"
+            command.Parameters.Clear()
             ' RuleID is the 1-based row position in the grid, so reordering rows changes the IDs.
-            EA.Parameters.AddWithValue("@RuleID", idx + 1)
-            EA.Parameters.AddWithValue("@Name", Actions)
-            EA.Parameters.AddWithValue("@ActionID", action)
-            EA.Parameters.AddWithValue("@Info", info)
-            EA.ExecuteNonQuery()
+            command.Parameters.AddWithValue("@RuleID", idx + 1)
+            command.Parameters.AddWithValue("@Name", Actions)
+            command.Parameters.AddWithValue("@ActionID", action)
+            command.Parameters.AddWithValue("@Info", info)
+            command.ExecuteNonQuery()
         Next
         giAppInfo += 1
     End Sub
