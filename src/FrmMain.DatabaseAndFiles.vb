@@ -345,7 +345,7 @@ Partial Public Class FrmMain
                 Next
 
                 If hop = 0 Or boz = 0 Or rol = 0 Or co = 0 Or b < 2 Then
-                    MsgBox("Datei ist fehlerhaft oder entspricht nicht der Formatvorgabe!", 48 + MsgBoxStyle.OkOnly, "Fehlerhafte Datei")
+                    MsgBox("Datei ist fehlerhaft oder entspricht nicht der Formatvorgabe!", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Fehlerhafte Datei")
                     Exit Sub
                 End If
 
@@ -363,7 +363,7 @@ Partial Public Class FrmMain
                 Next
                 anz_akt = lstRules.Count
                 If bErr Then
-                    MsgBox("Bezeichnungen im Aktionsteil dürfen nicht leer sein!", 48 + MsgBoxStyle.OkOnly, "Fehler im Aktionsteil")
+                    MsgBox("Bezeichnungen im Aktionsteil dürfen nicht leer sein!", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Fehler im Aktionsteil")
                     Exit Sub
                 End If
 
@@ -377,7 +377,7 @@ Partial Public Class FrmMain
                     Next
                 Next
                 If bErr Then
-                    MsgBox("Bezeichnungen im Aktionsteil müssen eindeutig sein!", 48 + MsgBoxStyle.OkOnly, "Fehler im Aktionsteil")
+                    MsgBox("Bezeichnungen im Aktionsteil müssen eindeutig sein!", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Fehler im Aktionsteil")
                     Exit Sub
                 End If
 
@@ -400,7 +400,7 @@ Partial Public Class FrmMain
                 Next
                 anz_bed = lstAttributes.Count
                 If bErr Then
-                    MsgBox("Bezeichnungen im Bedingungsteil dürfen nicht leer sein!", 48 + MsgBoxStyle.OkOnly, "Fehler im Bedingungsteil")
+                    MsgBox("Bezeichnungen im Bedingungsteil dürfen nicht leer sein!", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Fehler im Bedingungsteil")
                     Exit Sub
                 End If
                 ' Attribute names are the key of table Attributes, so they must be unique too.
@@ -408,7 +408,7 @@ Partial Public Class FrmMain
                     If lstAttributes.FindIndex(Function(x) x.AttributeName = lstAttributes(a).AttributeName) <> a Then bErr = True
                 Next
                 If bErr Then
-                    MsgBox("Bezeichnungen im Bedingungsteil müssen eindeutig sein!", 48 + MsgBoxStyle.OkOnly, "Fehler im Bedingungsteil")
+                    MsgBox("Bezeichnungen im Bedingungsteil müssen eindeutig sein!", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Fehler im Bedingungsteil")
                     Exit Sub
                 End If
 
@@ -542,7 +542,7 @@ Partial Public Class FrmMain
                 ConnectionWork = New System.Data.SQLite.SQLiteConnection
                 ' Quoting the path keeps spaces in the file name intact. SQLite creates the file
                 ' on Open if it does not exist.
-                ConnectionWork.ConnectionString = $"Data Source={""""}{gsDatabaseWork}{""""};"
+                ConnectionWork.ConnectionString = $"Data Source={ControlChars.Quote}{gsDatabaseWork}{ControlChars.Quote};"
                 ConnectionWork.Open()
 
                 gcAttributes.Clear()
@@ -683,7 +683,7 @@ Partial Public Class FrmMain
         Try
             Decompress(qbonefile)
         Catch
-            MsgBox("Datei ist fehlerhaft oder keine torlemexONE-Datei.", 48 + MsgBoxStyle.OkOnly, "Fehlerhafte Datei")
+            MsgBox("Datei ist fehlerhaft oder keine torlemexONE-Datei.", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Fehlerhafte Datei")
             gbProjectModified = False
             NewProject()
             Exit Sub
@@ -691,7 +691,7 @@ Partial Public Class FrmMain
 
         ' temporäre Db anlegen und öffnen
         ConnectionWork = New System.Data.SQLite.SQLiteConnection
-        ConnectionWork.ConnectionString = $"Data Source={""""}{gsDatabaseWork}{""""};"
+        ConnectionWork.ConnectionString = $"Data Source={ControlChars.Quote}{gsDatabaseWork}{ControlChars.Quote};"
         ConnectionWork.Open()
 
         ' initialize gc-structure

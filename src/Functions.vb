@@ -377,7 +377,7 @@ Module Functions
         ' The path is wrapped in double quotes so that spaces in the temp path do not split the
         ' connection string. SQLite creates the file on Open, but the ONE folder must already
         ' exist.
-        ConnectionWork.ConnectionString = String.Format("Data Source={0}{1}{0};", Chr(34), gsDatabaseWork)
+        ConnectionWork.ConnectionString = String.Format("Data Source={0}{1}{0};", ControlChars.Quote, gsDatabaseWork)
         ConnectionWork.Open()
     End Sub
 

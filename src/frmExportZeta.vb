@@ -54,7 +54,7 @@ Public Class frmExportZeta
         Dim sResults As String
         ' Taken once, so every row carries the same modification timestamp.
         Dim sAktuellesDatum As String = DateTime.Now.ToString("dd.MM.yyyy HH:mm")
-        Dim cQuote As Char = Chr(34)
+        Dim cQuote As Char = ControlChars.Quote
         Dim sZusatzInfo As String = ""
 
         'Datei zum Schreiben öffnen       
